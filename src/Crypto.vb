@@ -1,0 +1,52 @@
+Imports System.Security.Cryptography
+Imports System.Text
+Public Class Crypto
+
+
+    Public Shared Function EncryptTripleDES(ByVal sIn As String, ByVal sKey As String) As String
+
+        Dim DES As New TripleDESCryptoServiceProvider
+        Dim hashMD5 As New MD5CryptoServiceProvider
+        Dim bytesBuff() As Byte
+
+        sKey = ScrambleKey(sKey)
+
+        DES.Key = hashMD5.ComputeHash(System.Text.Encoding.ASCII.GetBytes(sKey))
+        DES.Mode = CipherMode.ECB
+        Dim DESEncrypter As ICryptoTransform = DES.CreateEncryptor
+        bytesBuff = System.Text.Encoding.ASCII.GetBytes(sIn)
+
+        Return Convert.ToBase64String(DESEncrypter.TransformFinalBlock(bytesBuff, 0, bytesBuff.Length))
+
+    End Function
+
+    Public Shared Function DecryptTripleDES(ByVal sOut As String, ByVal sKey As String) As String
+        Dim bytesBuff() As Byte
+        Dim strResult As String
+        Dim hashMD5 As New MD5CryptoServiceProvider
+        sKey = ScrambleKey(sKey)
+        Dim d As New TripleDESCryptoServiceProvider
+        d.Mode = CipherMode.ECB
+        d.Padding = PaddingMode.Zeros
+
+        d.Key = hashMD5.ComputeHash(Encoding.ASCII.GetBytes(sKey))
+        bytesBuff = Convert.FromBase64String(sOut)
+        Dim bytes As Byte() = d.CreateDecryptor.TransformFinalBlock(bytesBuff, 0, bytesBuff.Length)
+
+        strResult = Text.Encoding.ASCII.GetString(bytes, 0, bytes.Length)
+        Return System.Text.RegularExpressions.Regex.Replace(strResult, "[^A-Za-z0-9_.?,\s]", "")
+    End Function
+
+    Private Shared Function ScrambleKey(ByVal v_strKey As String) As String
+        Dim strTemp As New StringBuilder
+        Dim intCtr As Integer
+        Dim intKeyPos As Integer
+
+        For intCtr = 1 To v_strKey.Length
+            intKeyPos = v_strKey.Length - intCtr + 1
+            strTemp.Append(Mid(v_strKey, intKeyPos, 1))
+        Next
+        Dim str As String = strTemp.ToString()
+        Return strTemp.ToString
+    End Function
+End Class
