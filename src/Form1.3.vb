@@ -408,7 +408,7 @@ Partial Public Class Form1
                 Try
                     ' Date parts are not zero-padded, so month 3 appears as "3" rather than
                     ' "03".
-                    Dim dateuz = Year(Now).ToString() + "-" + Month(Now).ToString + "-" + Day(Now).ToString + " " + Hour(Now).ToString + ":" + Minute(Now).ToString + ":" + Second(Now).ToString
+                    Dim dateuz = Year(Now).ToString() + "-" + Month(Now).ToString + "-" + DateAndTime.Day(Now).ToString + " " + Hour(Now).ToString + ":" + Minute(Now).ToString + ":" + Second(Now).ToString
                     ' The queued record holds lat, lon, speed, angle and time with dot
                     ' decimals. This order differs from the position record sent above.
                     GLOBAL_MANUAL_ELEM_FILE_ATTENTE = GLOBAL_LAB_latitude.ToString.Replace(",", ".") & "," & GLOBAL_LAB_Longitude.ToString.Replace(",", ".") & "," & GLOBAL_LAB_vitesse.ToString.Replace(",", ".") & "," & GLOBAL_LAB_angle.ToString.Replace(",", ".") & "," & dateuz
@@ -476,7 +476,7 @@ Partial Public Class Form1
                 End Try
 
                 Try
-                    Dim dateuz = Year(Now).ToString() + "-" + Month(Now).ToString + "-" + Day(Now).ToString + " " + Hour(Now).ToString + ":" + Minute(Now).ToString + ":" + Second(Now).ToString
+                    Dim dateuz = Year(Now).ToString() + "-" + Month(Now).ToString + "-" + DateAndTime.Day(Now).ToString + " " + Hour(Now).ToString + ":" + Minute(Now).ToString + ":" + Second(Now).ToString
                     ' The flipped heading is written back with a dot decimal, matching the
                     ' other fields.
                     GLOBAL_MANUAL_ELEM_FILE_ATTENTE = GLOBAL_LAB_latitude.ToString.Replace(",", ".") & "," & GLOBAL_LAB_Longitude.ToString.Replace(",", ".") & "," & GLOBAL_LAB_vitesse.ToString.Replace(",", ".") & "," & reversangle.ToString.Replace(",", ".") & "," & dateuz

@@ -250,7 +250,7 @@ Partial Public Class Form1
 
         ' Skins, sounds and other files are resolved relative to the directory of the running
         ' assembly.
-        path = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase)
+        path = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location)
         Try
             GLOBAL_SKIN_NAME = "SKIN" & MyAppSettings.Skin
             GLOBAL_SKIN_NUMBER = MyAppSettings.Skin

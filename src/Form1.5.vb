@@ -205,7 +205,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-
+        ' LoadSettings hides this window behind the registration form, but Application.Run shows
+        ' the main form again: hide it once it is shown.
+        If MyAppSettings.UserName.Trim.Equals("") Then Me.BeginInvoke(New MethodInvoker(AddressOf Me.Hide))
     End Sub
 
     Private Sub PictureBox22_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox22.Click
@@ -251,7 +253,7 @@ Partial Public Class Form1
 
         Try
             ' Date parts are not zero-padded, so a minute of 7 is written as "7", not "07".
-            Dim date_report As Object = Year(Now()).ToString + "-" + Month(Now()).ToString + "-" + Day(Now()).ToString + " " + Hour(Now()).ToString + ":" + Minute(Now()).ToString + ":" + Second(Now()).ToString
+            Dim date_report As Object = Year(Now()).ToString + "-" + Month(Now()).ToString + "-" + DateAndTime.Day(Now()).ToString + " " + Hour(Now()).ToString + ":" + Minute(Now()).ToString + ":" + Second(Now()).ToString
             ' Decimal commas are swapped for points so the coordinates do not split into extra
             ' comma-separated fields. Queue line layout: type,lat,lon,0,0,date.
             GLOBAL_MANUAL_ELEM_FILE_ATTENTE = GLOBAL_REFERENCE_RADAR_LATITUDE.ToString.Replace(",", ".") + "," + GLOBAL_REFERENCE_RADAR_LONGITUDE.ToString.Replace(",", ".") + ",0,0," & date_report
@@ -273,7 +275,7 @@ Partial Public Class Form1
         GLOBAL_TYPE_UPD = "UPD_CONF_ABS"
 
         Try
-            Dim date_report As Object = Year(Now()).ToString + "-" + Month(Now()).ToString + "-" + Day(Now()).ToString + " " + Hour(Now()).ToString + ":" + Minute(Now()).ToString + ":" + Second(Now()).ToString
+            Dim date_report As Object = Year(Now()).ToString + "-" + Month(Now()).ToString + "-" + DateAndTime.Day(Now()).ToString + " " + Hour(Now()).ToString + ":" + Minute(Now()).ToString + ":" + Second(Now()).ToString
             GLOBAL_MANUAL_ELEM_FILE_ATTENTE = GLOBAL_REFERENCE_RADAR_LATITUDE.ToString.Replace(",", ".") + "," + GLOBAL_REFERENCE_RADAR_LONGITUDE.ToString.Replace(",", ".") + ",0,0," & date_report
             GLOBAL_FILE_ATTENTE.Items.Add(GLOBAL_TYPE_UPD + "," + GLOBAL_MANUAL_ELEM_FILE_ATTENTE)
         Catch
@@ -409,8 +411,7 @@ Partial Public Class Form1
     Private Sub PictureBox26_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox26.Click
         Panel4.Visible = False
 
-        Dim formT As Form = New Form4
-        formT.Show()
+        Form4.Show()
     End Sub
 
     Private Sub PictureBox30_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox30.Click
@@ -585,8 +586,7 @@ Partial Public Class Form1
     End Sub
     Private Sub PictureBox36_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox36.Click
         Panel4.Visible = False
-        Dim formT As Form = New Form4
-        formT.Show()
+        Form4.Show()
 
     End Sub
 

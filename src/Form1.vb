@@ -63,7 +63,7 @@ Partial Public Class Form1
             While fichier.Peek() >= 0
                 line = fichier.ReadLine()
                 ' DeCryptage des donnees du fichier
-                ListBox3.Items.Add(Crypto.DecryptTripleDES(line, "YOUR_ENCRYPTION_KEY"))
+                ListBox3.Items.Add(Crypto.DecryptTripleDES(line, "pellatia"))
             End While
             fichier.Close()
             File.Delete(path & "\ProxRad.dat")
@@ -210,7 +210,7 @@ Partial Public Class Form1
                 If compteur = 30 Then
                     Try
                         ' The fields are not zero-padded, so 9:05:03 gives "9:5:3".
-                        horodatage = Year(Now).ToString & "-" & Month(Now).ToString & "-" & Day(Now).ToString & " " & Hour(Now).ToString & ":" & Minute(Now).ToString & ":" & Second(Now).ToString
+                        horodatage = Year(Now).ToString & "-" & Month(Now).ToString & "-" & DateAndTime.Day(Now).ToString & " " & Hour(Now).ToString & ":" & Minute(Now).ToString & ":" & Second(Now).ToString
                         ' Decimal commas become dots because fields are comma-separated, e.g.
                         ' "UPD_POS,48.85,2.35,12.5,270,<horodatage>".
                         Chaine = "UPD_POS," & wInfo.Latitude.ToString.Replace(",", ".") & "," & wInfo.Longitude.ToString.Replace(",", ".") & "," & wInfo.Vitesse.ToString.Replace(",", ".") & "," & wInfo.Angle.ToString.Replace(",", ".") & "," & horodatage
@@ -250,7 +250,7 @@ Partial Public Class Form1
 
         Try
             ' Non-numeric speed text throws, and the catch shows "999" in the "R" colour.
-            GLOBAL_MAP_VITESSE = CType(Math.Round(LAB_Vitesse.Text), String)
+            GLOBAL_MAP_VITESSE = CType(Math.Round(CDbl(LAB_Vitesse.Text)), String)
             test = GLOBAL_MAP_VITESSE
             ' A rounded speed of 5 or less shows as 0 / "000".
             If test > 5 Then

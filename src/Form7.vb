@@ -3,6 +3,7 @@ Imports System.Math
 Imports OpenNETCF.IO.Serial
 Imports System.Runtime.InteropServices
 
+<StructLayout(LayoutKind.Sequential)> _
 Public Class NotifyLedSettingsInfo
     'Property ID
     Public LedNum As UInteger
@@ -21,6 +22,7 @@ Public Class NotifyLedSettingsInfo
     Public MetaCycleOff As Integer
 End Class
 
+<StructLayout(LayoutKind.Sequential)> _
 Public Class NotifyLedCountInfo
     'Property1
     Public cLeds As Integer
@@ -30,6 +32,7 @@ Public Class BatteryStatus
 
 #Region "Members"
     ' Power Status of the system
+    <StructLayout(LayoutKind.Sequential)> _
     Private Class SYSTEM_POWER_STATUS_EX
         ''' <summary>
         ''' Field order and types must match the native SYSTEM_POWER_STATUS_EX that

@@ -12,7 +12,7 @@ Public Class XMLConfig
         ' With no resolver, loading never fetches external resources such as DTDs that the file
         ' refers to.
         xmlDoc.XmlResolver = Nothing
-        fileName = filename
+        Me.fileName = filename
         ' A missing or unreadable file leaves the document empty, and the nodes below are then
         ' created so every setter has a place to write.
         Try
