@@ -31,6 +31,18 @@ Public Module Helpers
         Return target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(target, args)
     End Function
 
+    ''' <summary>
+    ''' Runs the message loop, as Application.Run does, for some seconds or until the condition holds.
+    ''' The 20 ms ticker must be off: it sleeps 100 ms a tick and DoEvents would never return.
+    ''' </summary>
+    Public Sub Pump(ByVal seconds As Double, Optional ByVal condition As Func(Of Boolean) = Nothing)
+        Dim finish As DateTime = DateTime.Now.AddSeconds(seconds)
+        While DateTime.Now < finish AndAlso (condition Is Nothing OrElse Not condition())
+            Application.DoEvents()
+            Thread.Sleep(20)
+        End While
+    End Sub
+
     Public Sub WriteSettings(ByVal ParamArray pairs As String())
         Dim settings As New PellaTia.MyAppSettings(Nothing, "AppSettings.xml")
         For i As Integer = 0 To pairs.Length - 1 Step 2
@@ -50,9 +62,53 @@ Public Module Helpers
         For Each form As Form In Application.OpenForms
             open.Add(form)
         Next
+        ' A default instance that was never shown is not among the open forms.
+        Dim forms As Object = Global.PellaTia.My.MyProject.Forms
+        open.Add(CType(forms.GetType().GetField("m_Form1").GetValue(forms), Form))
         For Each form As Form In open
+            If form Is Nothing Then Continue For
+            ' The designers' timers and the GPS outlive a disposed form: stop them.
+            For Each field As FieldInfo In form.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance)
+                Dim value As Object = field.GetValue(form)
+                If TypeOf value Is System.Windows.Forms.Timer Then CType(value, System.Windows.Forms.Timer).Enabled = False
+                If TypeOf value Is PellaTia.ClassGPS Then CType(value, PellaTia.ClassGPS).Stop()
+            Next
             form.Dispose()
         Next
+        Global.PellaTia.My.MyProject.Forms.Form1 = Nothing
+        Global.PellaTia.My.MyProject.Forms.Form5 = Nothing
     End Sub
 
 End Module
+
+''' <summary>
+''' The GPS receiver stand-in (stubs/gps/start-gps) for one test, its port linked at /dev/ttyUSB7,
+''' a name SerialPort.GetPortNames lists; one second of driving every period milliseconds.
+''' </summary>
+Public Class GpsStandIn
+    Implements IDisposable
+
+    Public Const Port As String = "/dev/ttyUSB7"
+    Public Shared ReadOnly Folder As String = System.IO.Path.Combine(ProgramFolder(), "..", "..", "..", "stubs", "gps")
+    Private ReadOnly script As Process
+
+    Public Sub New(Optional ByVal route As String = Nothing, Optional ByVal period As Integer = 200)
+        If route Is Nothing Then route = System.IO.Path.Combine(Folder, "route.txt")
+        Dim start As New ProcessStartInfo("bash", String.Format("""{0}"" {1} ""{2}"" {3}", System.IO.Path.Combine(Folder, "start-gps"), Port, route, period))
+        start.UseShellExecute = False
+        script = Process.Start(start)
+        Pump(5, Function() File.Exists(Port))
+        Thread.Sleep(1500)
+    End Sub
+
+    ''' <summary>Stops the feeder alone: the port stays open and silent.</summary>
+    Public Sub StopFeeding()
+        Process.Start("pkill", "-f GpsFeeder.exe").WaitForExit()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Process.Start("kill", "-TERM " & script.Id).WaitForExit()
+        script.WaitForExit(5000)
+    End Sub
+
+End Class

@@ -294,6 +294,7 @@ Public Class ClassGPS
 
             pTimer.Interval = pInterval
             pTimer.Enabled = True
+            pLastReception = Environment.TickCount
         End If
 
     End Sub
@@ -371,6 +372,12 @@ Public Class ClassGPS
     Private Sub pTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles pTimer.Tick
 
         If newsock.IsOpen = False Then Exit Sub
+
+        ' No valid sentence for Timeout milliseconds while the port is open.
+        If Environment.TickCount - pLastReception > pTimeout Then
+            RaiseEvent TimeoutOccurs()
+            Exit Sub
+        End If
 
         Dim b(512) As Byte
 

@@ -34,7 +34,8 @@ Public Class Class_Commport
                 Form5.Label1.Refresh()
                 Dim i As Integer = 1
                 Do
-                    message_rec = message_rec & myPort.ReadExisting
+                    ' Mono's ReadExisting waits for data when none has arrived; Windows returns "".
+                    If myPort.BytesToRead > 0 Then message_rec = message_rec & myPort.ReadExisting
                     If InStr(message_rec, "$") > 0 Then
                         result = message_rec
                     End If

@@ -255,7 +255,8 @@ Partial Class Form1
         Me.ListBox1.ForeColor = System.Drawing.Color.Yellow
         Me.ListBox1.Location = New System.Drawing.Point(684, 23)
         Me.ListBox1.Name = "ListBox1"
-        Me.ListBox1.Size = New System.Drawing.Size(1015, 2)
+        ' A few lines high: Mono scrolls a list lower than a line past its end when a line is selected.
+        Me.ListBox1.Size = New System.Drawing.Size(1015, 80)
         Me.ListBox1.TabIndex = 175
         '
         'ListBox4
