@@ -67,6 +67,14 @@ Public Class TileProviders
         End If
     End Sub
 
+    ''' <summary>
+    ''' Adds a provider at the end of the list; the selection stays where it was.
+    ''' </summary>
+    Public Sub Add(ByVal provider As TileProvider)
+        ReDim Preserve providerList(providerList.Length)
+        providerList(providerList.Length - 1) = provider
+    End Sub
+
     Public Sub Clear()
         ReDim providerList(-1)
         iterator = -1
