@@ -11,14 +11,6 @@ Public Class GpsTests
         FreshStart()
     End Sub
 
-    Private Function StartCockpit() As Form1
-        WriteSettings("UserName", "jean", "key", "k-1", "Portname", GpsStandIn.Port, "Angle", "30", "Distance", "1000", "Tick", "3")
-        Dim cockpit As Form1 = Global.PellaTia.My.MyProject.Forms.Form1
-        cockpit.MyTickerTimer.Enabled = False
-        cockpit.Show()
-        Return cockpit
-    End Function
-
     Private Shared Function Receiver(ByVal cockpit As Form1) As ClassGPS
         Return CType(GetType(Form1).GetField("_pGPS", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(cockpit), ClassGPS)
     End Function
@@ -33,7 +25,7 @@ Public Class GpsTests
             Click(screen.BOU_Enregistrer)
             Dim cockpit As Form1 = Global.PellaTia.My.MyProject.Forms.Form1
             Try
-                Assert.Equal("25", GLOBAL_ANGLE_VALUE)
+                Assert.Equal(25, GLOBAL_ANGLE_VALUE)
                 Assert.Equal(GpsStandIn.Port, GLOBAL_PORT_NAME)
                 Assert.True(Receiver(cockpit).IsRunning)
             Finally

@@ -32,16 +32,49 @@ Public Module Helpers
     End Function
 
     ''' <summary>
-    ''' Runs the message loop, as Application.Run does, for some seconds or until the condition holds.
-    ''' The 20 ms ticker must be off: it sleeps 100 ms a tick and DoEvents would never return.
+    ''' Runs the message loop, as the program does, for some seconds or until the condition holds.
     ''' </summary>
     Public Sub Pump(ByVal seconds As Double, Optional ByVal condition As Func(Of Boolean) = Nothing)
         Dim finish As DateTime = DateTime.Now.AddSeconds(seconds)
-        While DateTime.Now < finish AndAlso (condition Is Nothing OrElse Not condition())
-            Application.DoEvents()
-            Thread.Sleep(20)
-        End While
+        Dim context As New ApplicationContext()
+        Dim watch As New System.Windows.Forms.Timer With {.Interval = 20}
+        AddHandler watch.Tick, Sub()
+                                   If DateTime.Now >= finish OrElse (condition IsNot Nothing AndAlso condition()) Then
+                                       watch.Stop()
+                                       context.ExitThread()
+                                   End If
+                               End Sub
+        watch.Start()
+        Application.Run(context)
+        watch.Dispose()
     End Sub
+
+    ''' <summary>
+    ''' The cockpit as a user starts it with a settings file holding a user, a key, numeric Angle
+    ''' and Distance and the GPS stand-in's port, once the first valid sentence has come.
+    ''' </summary>
+    Public Function StartCockpit(Optional ByVal key As String = "k-1") As PellaTia.Form1
+        WriteSettings("UserName", "jean", "key", key, "Portname", GpsStandIn.Port, "Angle", "30", "Distance", "1000", "Tick", "3",
+                      "Map_Mobby", "OUI", "Map_fix", "OUI", "Map_Mobile", "OUI", "Map_Acc", "OUI", "Map_Sos", "NON")
+        Dim cockpit As PellaTia.Form1 = Global.PellaTia.My.MyProject.Forms.Form1
+        cockpit.MyTickerTimer.Enabled = False
+        cockpit.Show()
+        Pump(5, Function() cockpit.PAN_Alerte.BackColor = Color.Lime)
+        Return cockpit
+    End Function
+
+    ''' <summary>An account of the server stand-in, registered as Enregistrement does; its key.</summary>
+    Public Function NewAccount() As String
+        Dim key As String = Guid.NewGuid().ToString()
+        Ask(PellaTia.httplink8 & "essai&password=pw&email=" & key & "@example.org&key=" & key & "&country=France")
+        Return key
+    End Function
+
+    Public Function Ask(ByVal url As String) As String
+        Using client As New Net.WebClient()
+            Return client.DownloadString(url)
+        End Using
+    End Function
 
     Public Sub WriteSettings(ByVal ParamArray pairs As String())
         Dim settings As New PellaTia.MyAppSettings(Nothing, "AppSettings.xml")
@@ -77,6 +110,10 @@ Public Module Helpers
         Next
         Global.PellaTia.My.MyProject.Forms.Form1 = Nothing
         Global.PellaTia.My.MyProject.Forms.Form5 = Nothing
+        ' Settings that LoadSettings leaves as they were when the file lacks them.
+        PellaTia.GLOBAL_ANGLE_VALUE = 0
+        PellaTia.GLOBAL_DISTANCE = ""
+        PellaTia.GLOBAL_PORT_NAME = ""
     End Sub
 
 End Module

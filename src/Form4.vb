@@ -175,7 +175,7 @@ Public Class Form4
         Invalidate()
     End Sub
 
-    Private Sub Form4_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub Form4_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         GLOBAL_MAP_ACTIVE = True
         Suivi.Enabled = True
     End Sub

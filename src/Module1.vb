@@ -35,7 +35,7 @@ Module Module1
 
     ' Parametres lus dans AppSettings.xml
     Public GLOBAL_PORT_NAME As String = ""
-    Public GLOBAL_ANGLE_VALUE As String = ""
+    Public GLOBAL_ANGLE_VALUE As Integer = 0
     Public GLOBAL_DISTANCE As String = ""
     Public GLOBAL_TICK As Integer = 1
     Public GLOBAL_MAP_MOBBY As String = ""
@@ -147,11 +147,18 @@ Module Module1
     Public Declare Function NLedSetDevice Lib "coredll.dll" (ByVal nID As UInteger, ByVal pOutput As NotifyLedSettingsInfo) As Boolean
     Public Declare Sub SystemIdleTimerReset Lib "coredll.dll" ()
 
+    Private Function FormOf(ByVal handle As IntPtr) As Form
+        For Each candidate As Form In Application.OpenForms
+            If candidate.Handle = handle Then Return candidate
+        Next
+        Return Nothing
+    End Function
+
     ''' <summary>
     ''' Acts on the form that owns the handle: 6 minimises it, 3 maximises it.
     ''' </summary>
     Public Function ShowWindow(ByVal handle As IntPtr, ByVal nCmdShow As Integer) As Boolean
-        Dim target As Form = TryCast(Control.FromHandle(handle), Form)
+        Dim target As Form = FormOf(handle)
         If target Is Nothing Then Return False
         If nCmdShow = 6 Then target.WindowState = FormWindowState.Minimized
         If nCmdShow = 3 Then target.WindowState = FormWindowState.Maximized
@@ -159,7 +166,7 @@ Module Module1
     End Function
 
     Public Function SetForegroundWindow(ByVal handle As IntPtr) As Boolean
-        Dim target As Form = TryCast(Control.FromHandle(handle), Form)
+        Dim target As Form = FormOf(handle)
         If target Is Nothing Then Return False
         target.Show()
         target.BringToFront()

@@ -12,11 +12,14 @@ Module UnmanagedMutex
     ''' </summary>
     Public Const LMEM_ZEROINIT As Integer = &H40
 
+    ''' <summary>
+    ''' The name goes as a plain wide string: Mono cannot pass Nothing the Visual Basic way.
+    ''' </summary>
     Public Declare Unicode Function CreateEvent Lib "coredll.dll" _
             (ByVal lpEventAttributes As IntPtr, _
              ByVal bManualReset As Integer, _
              ByVal bInitialState As Integer, _
-             ByVal lpName As String) As IntPtr
+             <MarshalAs(UnmanagedType.LPWStr)> ByVal lpName As String) As IntPtr
 
 
     ''' <summary>
