@@ -63,6 +63,28 @@ Public Module Helpers
         Return cockpit
     End Function
 
+    ''' <summary>
+    ''' Runs a job on the cockpit driven by the GPS stand-in with an account of the server
+    ''' stand-in, then stops its GPS.
+    ''' </summary>
+    Public Sub Driving(ByVal job As Action(Of PellaTia.Form1), Optional ByVal route As String = Nothing, Optional ByVal period As Integer = 1000)
+        Using New GpsStandIn(route, period)
+            Dim cockpit As PellaTia.Form1 = StartCockpit(NewAccount())
+            Try
+                job(cockpit)
+            Finally
+                cockpit.StopGPS()
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>The radars and events near the position, fetched and listed as the timers do.</summary>
+    Public Sub LoadRadars(ByVal cockpit As PellaTia.Form1)
+        PellaTia.GLOBAL_COLLECTE_RADAR = 2
+        cockpit.thread_collecte_bis()
+        Tick(cockpit.Thread_Collecte)
+    End Sub
+
     ''' <summary>An account of the server stand-in, registered as Enregistrement does; its key.</summary>
     Public Function NewAccount() As String
         Dim key As String = Guid.NewGuid().ToString()

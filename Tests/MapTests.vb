@@ -12,59 +12,52 @@ Public Class MapTests
 
     <Fact>
     Public Sub TheMapDrawsTheTilesAroundThePositionWithItsMarksAndZooms()
-        Using New GpsStandIn(Nothing, 1000)
-            Dim cockpit As Form1 = StartCockpit(NewAccount())
-            Try
-                GLOBAL_COLLECTE_RADAR = 2
-                cockpit.thread_collecte_bis()
-                Tick(cockpit.Thread_Collecte)
-                Click(cockpit.PictureBox5)
-                Click(cockpit.PictureBox26)
-                Dim map As Form4 = Global.PellaTia.My.MyProject.Forms.Form4
-                Assert.True(map.Visible)
-                Assert.True(GLOBAL_MAP_ACTIVE)
-                If Directory.Exists(map.CacheFolder()) Then Directory.Delete(map.CacheFolder(), True)
-                Dim arrived As Integer = 0
-                AddHandler map.Downloader.DownloadedTile, Sub(tile) Threading.Interlocked.Increment(arrived)
-                Dim here As Point = Form4.TileNumbers(CDbl(GLOBAL_LAB_latitude), CDbl(GLOBAL_LAB_Longitude), 13)
-                map.Refresh()
-                Pump(10, Function() File.Exists(System.IO.Path.Combine(map.CacheFolder(), "13_" & here.X & "_" & here.Y & ".png")))
-                Assert.True(File.Exists(System.IO.Path.Combine(map.CacheFolder(), "13_" & here.X & "_" & here.Y & ".png")))
-                Pump(2, Function() arrived > 0)
-                Assert.True(arrived > 0)
+        Driving(Sub(cockpit)
+            LoadRadars(cockpit)
+            Click(cockpit.PictureBox5)
+            Click(cockpit.PictureBox26)
+            Dim map As Form4 = Global.PellaTia.My.MyProject.Forms.Form4
+            Assert.True(map.Visible)
+            Assert.True(GLOBAL_MAP_ACTIVE)
+            If Directory.Exists(map.CacheFolder()) Then Directory.Delete(map.CacheFolder(), True)
+            Dim arrived As Integer = 0
+            AddHandler map.Downloader.DownloadedTile, Sub(tile) Threading.Interlocked.Increment(arrived)
+            Dim here As Point = Form4.TileNumbers(CDbl(GLOBAL_LAB_latitude), CDbl(GLOBAL_LAB_Longitude), 13)
+            map.Refresh()
+            Pump(10, Function() File.Exists(System.IO.Path.Combine(map.CacheFolder(), "13_" & here.X & "_" & here.Y & ".png")))
+            Assert.True(File.Exists(System.IO.Path.Combine(map.CacheFolder(), "13_" & here.X & "_" & here.Y & ".png")))
+            Pump(2, Function() arrived > 0)
+            Assert.True(arrived > 0)
 
-                Dim marks As List(Of String) = map.Marks().Select(Function(m) m.Key).ToList()
-                Assert.Equal("V", marks(0))
-                Assert.Contains("F", marks)
-                Assert.Contains("M", marks)
-                Assert.Contains("A", marks)
-                Assert.DoesNotContain("O", marks)
+            Dim marks As List(Of String) = map.Marks().Select(Function(m) m.Key).ToList()
+            Assert.Equal("V", marks(0))
+            Assert.Contains("F", marks)
+            Assert.Contains("M", marks)
+            Assert.Contains("A", marks)
+            Assert.DoesNotContain("O", marks)
 
-                Click(map.BOU_Plus)
-                Assert.Equal(14, map.Zoom)
-                map.Refresh()
-                Pump(10, Function() Directory.GetFiles(map.CacheFolder(), "14_*").Length > 0)
-                Assert.NotEmpty(Directory.GetFiles(map.CacheFolder(), "14_*"))
-                map.Zoom = map.MaxZoom()
-                Click(map.BOU_Plus)
-                Assert.Equal(19, map.Zoom)
-                map.Zoom = map.MinZoom()
-                Click(map.BOU_Moins)
-                Assert.Equal(0, map.Zoom)
+            Click(map.BOU_Plus)
+            Assert.Equal(14, map.Zoom)
+            map.Refresh()
+            Pump(10, Function() Directory.GetFiles(map.CacheFolder(), "14_*").Length > 0)
+            Assert.NotEmpty(Directory.GetFiles(map.CacheFolder(), "14_*"))
+            map.Zoom = map.MaxZoom()
+            Click(map.BOU_Plus)
+            Assert.Equal(19, map.Zoom)
+            map.Zoom = map.MinZoom()
+            Click(map.BOU_Moins)
+            Assert.Equal(0, map.Zoom)
 
-                ' After an alert the map comes back (a window manager would also maximise it).
-                map.Hide()
-                CType(GetType(Form1).GetField("radar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(cockpit), radar).cache_masque_radar()
-                Assert.True(map.Visible)
+            ' After an alert the map comes back (a window manager would also maximise it).
+            map.Hide()
+            CType(GetType(Form1).GetField("radar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(cockpit), radar).cache_masque_radar()
+            Assert.True(map.Visible)
 
-                cockpit.MyTickerTimer.Enabled = False
-                map.Close()
-                Assert.False(GLOBAL_MAP_ACTIVE)
-                Assert.True(cockpit.MyTickerTimer.Enabled)
-            Finally
-                cockpit.StopGPS()
-            End Try
-        End Using
+            cockpit.MyTickerTimer.Enabled = False
+            map.Close()
+            Assert.False(GLOBAL_MAP_ACTIVE)
+            Assert.True(cockpit.MyTickerTimer.Enabled)
+        End Sub)
     End Sub
 
     <Fact>

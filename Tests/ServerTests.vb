@@ -118,221 +118,182 @@ Public Class ServerTests
 
     <Fact>
     Public Sub QueuedPositionsReachTheServerOneByOneUnlessTheKeyIsUnknown()
-        Dim key As String = NewAccount()
-        Using New GpsStandIn(Nothing, 1000)
-            Dim cockpit As Form1 = StartCockpit(key)
-            Try
-                cockpit.GLOBAL_FILE_ATTENTE.Items.Add("UPD_POS,48.6512,2.3911,100,180,2026-12-16 9:5:3")
-                cockpit.GLOBAL_FILE_ATTENTE.Items.Add("UPD_POS,48.6500,2.3920,100,180,2026-12-16 9:5:33")
-                SendQueued(cockpit)
-                Assert.Equal("", GLOBAL_SLUG_UPD_POS)
-                Assert.Equal(1, cockpit.GLOBAL_FILE_ATTENTE.Items.Count)
-                Assert.Contains("48.6512,2.3911,180,0,", Ask(httplink4 & "48.65&lon=2.39&key=u-0002"))
+        Driving(Sub(cockpit)
+            cockpit.GLOBAL_FILE_ATTENTE.Items.Add("UPD_POS,48.6512,2.3911,100,180,2026-12-16 9:5:3")
+            cockpit.GLOBAL_FILE_ATTENTE.Items.Add("UPD_POS,48.6500,2.3920,100,180,2026-12-16 9:5:33")
+            SendQueued(cockpit)
+            Assert.Equal("", GLOBAL_SLUG_UPD_POS)
+            Assert.Equal(1, cockpit.GLOBAL_FILE_ATTENTE.Items.Count)
+            Assert.Contains("48.6512,2.3911,180,0,", Ask(httplink4 & "48.65&lon=2.39&key=u-0002"))
 
-                GLOBAL_LAB_DEVICE_ID = "inconnue"
-                SendQueued(cockpit)
-                Assert.StartsWith("UPD_POS,48.6500,2.3920", GLOBAL_SLUG_UPD_POS)
-                Assert.EndsWith("ACTIVATION SUSPENDUE/EN ATTENTE", GLOBAL_LAB_Localisation)
-            Finally
-                cockpit.StopGPS()
-            End Try
-        End Using
+            GLOBAL_LAB_DEVICE_ID = "inconnue"
+            SendQueued(cockpit)
+            Assert.StartsWith("UPD_POS,48.6500,2.3920", GLOBAL_SLUG_UPD_POS)
+            Assert.EndsWith("ACTIVATION SUSPENDUE/EN ATTENTE", GLOBAL_LAB_Localisation)
+        End Sub)
     End Sub
 
     <Fact>
     Public Sub TheRoadTheLocalityAndTheCountryAreShown()
-        Using New GpsStandIn(Nothing, 1000)
-            Dim cockpit As Form1 = StartCockpit(NewAccount())
-            Try
-                GLOBAL_COLLECTE_GOOGLE = 1
-                cockpit.Thread_collecte_generale()
-                Assert.Equal("Autoroute du Soleil-Juvisy-sur-Orge", GLOBAL_LAB_Localisation)
-                Assert.Equal("A6", GLOBAL_VOIE)
-                Assert.Equal("FR", GLOBAL_COUNTRY)
-                Tick(cockpit.Timer2)
-                Assert.Equal("Autoroute du Soleil-Juvisy-sur-Orge", cockpit.LAB_localisation.Text)
-                Assert.Equal("A6", cockpit.Label41.Text)
-                Assert.Equal(Color.Blue, cockpit.Label41.BackColor)
-                cockpit.PictureBox24.Image = Nothing
-                GLOBAL_SLUG_UPD_POS = ""
-                Tick(cockpit.Alimentation_SLUG_MAJ)
-                Assert.NotNull(cockpit.PictureBox24.Image)
-            Finally
-                cockpit.StopGPS()
-            End Try
-        End Using
+        Driving(Sub(cockpit)
+            GLOBAL_COLLECTE_GOOGLE = 1
+            cockpit.Thread_collecte_generale()
+            Assert.Equal("Autoroute du Soleil-Juvisy-sur-Orge", GLOBAL_LAB_Localisation)
+            Assert.Equal("A6", GLOBAL_VOIE)
+            Assert.Equal("FR", GLOBAL_COUNTRY)
+            Tick(cockpit.Timer2)
+            Assert.Equal("Autoroute du Soleil-Juvisy-sur-Orge", cockpit.LAB_localisation.Text)
+            Assert.Equal("A6", cockpit.Label41.Text)
+            Assert.Equal(Color.Blue, cockpit.Label41.BackColor)
+            cockpit.PictureBox24.Image = Nothing
+            GLOBAL_SLUG_UPD_POS = ""
+            Tick(cockpit.Alimentation_SLUG_MAJ)
+            Assert.NotNull(cockpit.PictureBox24.Image)
+        End Sub)
     End Sub
 
     <Fact>
     Public Sub RadarsEventsAndOtherUsersNearThePositionAreListed()
-        Using New GpsStandIn(Nothing, 1000)
-            Dim cockpit As Form1 = StartCockpit(NewAccount())
-            Try
-                GLOBAL_COLLECTE_RADAR = 2
-                cockpit.thread_collecte_bis()
-                Tick(cockpit.Aff_sentinel)
-                Tick(cockpit.Thread_Collecte)
-                Dim radars As String() = cockpit.ListBox3.Items.Cast(Of String)().ToArray()
-                Assert.Contains("48.67,2.3825,170,90,1,0,F,N7", radars)
-                Assert.Contains(radars, Function(line) line.StartsWith("48.6375,2.405,156,90,2,") AndAlso line.Contains(",M,"))
-                Assert.DoesNotContain(radars, Function(line) line.StartsWith("45.764,"))
-                Dim events As String() = cockpit.ListBox5.Items.Cast(Of String)().ToArray()
-                Assert.Contains("48.655,2.387,,0,101,0,A", events)
-                Assert.Contains(events, Function(line) line.EndsWith(",S"))
-                Assert.Equal(events.Count(Function(line) line.EndsWith(",S")).ToString(), cockpit.LAB_Sentinel.Text)
-            Finally
-                cockpit.StopGPS()
-            End Try
-        End Using
+        Driving(Sub(cockpit)
+            GLOBAL_COLLECTE_RADAR = 2
+            cockpit.thread_collecte_bis()
+            Tick(cockpit.Aff_sentinel)
+            Tick(cockpit.Thread_Collecte)
+            Dim radars As String() = cockpit.ListBox3.Items.Cast(Of String)().ToArray()
+            Assert.Contains("48.67,2.3825,170,90,1,0,F,N7", radars)
+            Assert.Contains(radars, Function(line) line.StartsWith("48.6375,2.405,156,90,2,") AndAlso line.Contains(",M,"))
+            Assert.DoesNotContain(radars, Function(line) line.StartsWith("45.764,"))
+            Dim events As String() = cockpit.ListBox5.Items.Cast(Of String)().ToArray()
+            Assert.Contains("48.655,2.387,,0,101,0,A", events)
+            Assert.Contains(events, Function(line) line.EndsWith(",S"))
+            Assert.Equal(events.Count(Function(line) line.EndsWith(",S")).ToString(), cockpit.LAB_Sentinel.Text)
+        End Sub)
     End Sub
 
     <Fact>
     Public Sub ARadarOnTheRouteIsPreviewedThenAlertedAndTheMaskCanBeMutedAndDismissed()
         Dim approach As String = System.IO.Path.GetTempFileName()
         File.WriteAllLines(approach, New String() {"48.6850;2.37875;110", "48.6500;2.3875;110"})
-        Using New GpsStandIn(approach, 300)
-            Dim cockpit As Form1 = StartCockpit(NewAccount())
-            Try
-                GLOBAL_COLLECTE_RADAR = 2
-                cockpit.thread_collecte_bis()
-                Tick(cockpit.Thread_Collecte)
-                Pump(10, Function() cockpit.LAB_DISTANCE_RADAR.Text.EndsWith(" Km"))
-                Assert.Equal("FIXE", cockpit.LAB_TYPE_RADAR.Text)
-                Pump(20, Function() cockpit.Masque.Visible)
-                Assert.True(cockpit.Masque.Visible)
-                Assert.EndsWith(" M", cockpit.LAB_DISTANCE_RADAR.Text)
-                Assert.Equal(Color.Red, cockpit.LAB_cockpit.ForeColor)
-                Assert.True(cockpit.cache_panel.Enabled)
-                ' The alert sound and the vibration start under 800 m.
-                Pump(10, Function() ACTUAL_SOUND_COUNT > 0)
-                Assert.True(ACTUAL_SOUND_COUNT > 0)
+        Driving(Sub(cockpit)
+            LoadRadars(cockpit)
+            Pump(10, Function() cockpit.LAB_DISTANCE_RADAR.Text.EndsWith(" Km"))
+            Assert.Equal("FIXE", cockpit.LAB_TYPE_RADAR.Text)
+            Pump(20, Function() cockpit.Masque.Visible)
+            Assert.True(cockpit.Masque.Visible)
+            Assert.EndsWith(" M", cockpit.LAB_DISTANCE_RADAR.Text)
+            Assert.Equal(Color.Red, cockpit.LAB_cockpit.ForeColor)
+            Assert.True(cockpit.cache_panel.Enabled)
+            ' The alert sound and the vibration start under 800 m.
+            Pump(10, Function() ACTUAL_SOUND_COUNT > 0)
+            Assert.True(ACTUAL_SOUND_COUNT > 0)
 
-                Click(cockpit.PictureBox13)
-                Assert.False(GLOBAL_SOUND_STATUS)
-                Tick(cockpit.cache_panel)
-                Assert.False(cockpit.Masque.Visible)
-                Assert.True(GLOBAL_SOUND_STATUS)
-                Pump(10, Function() cockpit.Masque.Visible)
-                Click(cockpit.PictureBox38)
-                Assert.False(cockpit.Masque.Visible)
-                Assert.Equal(45000, cockpit.cherche_radar.Interval)
-            Finally
-                cockpit.StopGPS()
-            End Try
-        End Using
+            Click(cockpit.PictureBox13)
+            Assert.False(GLOBAL_SOUND_STATUS)
+            Tick(cockpit.cache_panel)
+            Assert.False(cockpit.Masque.Visible)
+            Assert.True(GLOBAL_SOUND_STATUS)
+            Pump(10, Function() cockpit.Masque.Visible)
+            Click(cockpit.PictureBox38)
+            Assert.False(cockpit.Masque.Visible)
+            Assert.Equal(45000, cockpit.cherche_radar.Interval)
+        End Sub, approach, 300)
         File.Delete(approach)
     End Sub
 
     <Fact>
     Public Sub ManualReportsAndConfirmationsReachTheServerAndACancelledOneDoesNot()
-        Using New GpsStandIn(Nothing, 1000)
-            Dim cockpit As Form1 = StartCockpit(NewAccount())
-            Try
-                Click(cockpit.PictureBox3)
-                Assert.True(cockpit.Panel2.Visible)
-                Click(cockpit.PictureBox11)
-                Tick(cockpit.Timer_envoi)
-                Dim report As String = CStr(cockpit.GLOBAL_FILE_ATTENTE.Items(0))
-                Assert.StartsWith("UPD_FIX,48.", report)
-                SendQueued(cockpit)
-                Dim fields As String() = report.Split(","c)
-                Assert.Contains(fields(1) & "," & fields(2) & "," & Math.Round(CDbl(fields(4).Replace(".", ","))) & ",110,", Ask(httplink4 & fields(1) & "&lon=" & fields(2) & "&key=u-0002"))
+        Driving(Sub(cockpit)
+            Click(cockpit.PictureBox3)
+            Assert.True(cockpit.Panel2.Visible)
+            Click(cockpit.PictureBox11)
+            Tick(cockpit.Timer_envoi)
+            Dim report As String = CStr(cockpit.GLOBAL_FILE_ATTENTE.Items(0))
+            Assert.StartsWith("UPD_FIX,48.", report)
+            SendQueued(cockpit)
+            Dim fields As String() = report.Split(","c)
+            Assert.Contains(fields(1) & "," & fields(2) & "," & Math.Round(CDbl(fields(4).Replace(".", ","))) & ",110,", Ask(httplink4 & fields(1) & "&lon=" & fields(2) & "&key=u-0002"))
 
-                Click(cockpit.PictureBox2)
-                Click(cockpit.PictureBox7)
-                Tick(cockpit.Timer_envoi)
-                Assert.Equal(0, cockpit.GLOBAL_FILE_ATTENTE.Items.Count)
+            Click(cockpit.PictureBox2)
+            Click(cockpit.PictureBox7)
+            Tick(cockpit.Timer_envoi)
+            Assert.Equal(0, cockpit.GLOBAL_FILE_ATTENTE.Items.Count)
 
-                Dim before As String = Ask(httplink4 & "48.6375&lon=2.405&key=u-0002").Split(New String() {vbLf}, StringSplitOptions.None).First(Function(line) line.StartsWith("48.6375,2.405,"))
-                GLOBAL_REFERENCE_RADAR_LATITUDE = "48.6375"
-                GLOBAL_REFERENCE_RADAR_LONGITUDE = "2.405"
-                Click(cockpit.PictureBox19)
-                Assert.StartsWith("UPD_CONF_PRES,48.6375,2.405,0,0,", CStr(cockpit.GLOBAL_FILE_ATTENTE.Items(0)))
-                SendQueued(cockpit)
-                Dim after As String = Ask(httplink4 & "48.6375&lon=2.405&key=u-0002").Split(New String() {vbLf}, StringSplitOptions.None).First(Function(line) line.StartsWith("48.6375,2.405,"))
-                Assert.Equal(CInt(before.Split(","c)(7)) + 1, CInt(after.Split(","c)(7)))
-            Finally
-                cockpit.StopGPS()
-            End Try
-        End Using
+            Dim before As String = Ask(httplink4 & "48.6375&lon=2.405&key=u-0002").Split(New String() {vbLf}, StringSplitOptions.None).First(Function(line) line.StartsWith("48.6375,2.405,"))
+            GLOBAL_REFERENCE_RADAR_LATITUDE = "48.6375"
+            GLOBAL_REFERENCE_RADAR_LONGITUDE = "2.405"
+            Click(cockpit.PictureBox19)
+            Assert.StartsWith("UPD_CONF_PRES,48.6375,2.405,0,0,", CStr(cockpit.GLOBAL_FILE_ATTENTE.Items(0)))
+            SendQueued(cockpit)
+            Dim after As String = Ask(httplink4 & "48.6375&lon=2.405&key=u-0002").Split(New String() {vbLf}, StringSplitOptions.None).First(Function(line) line.StartsWith("48.6375,2.405,"))
+            Assert.Equal(CInt(before.Split(","c)(7)) + 1, CInt(after.Split(","c)(7)))
+        End Sub)
     End Sub
 
     <Fact>
     Public Sub TrafficScrollsJamsThenAccidentsAndForm8ShowsTheirDetails()
-        Using New GpsStandIn(Nothing, 1000)
-            Dim cockpit As Form1 = StartCockpit(NewAccount())
-            Try
-                GLOBAL_COLLECTE_TRAFIC = 20
-                cockpit.thread_collecte_bis()
-                Assert.Equal(3, GLOBAL_BOUCHON_NUMBER)
-                Assert.Equal(3, GLOBAL_ACCIDENT_NUMBER)
-                GLOBAL_INDICE_BOUCHON_TICKER = 0
-                GLOBAL_INDICE_ACCIDENT_TICKER = 0
-                Dim shown As New List(Of String)
-                For i As Integer = 1 To 6
-                    cockpit.Panel3.Left = -cockpit.Panel3.Width
-                    Tick(cockpit.MyTickerTimer)
-                    shown.Add(cockpit.Label35.Text & ": " & cockpit.Label21.Text)
-                Next
-                Assert.Matches("^BOUCHON: A [0-9]+\.[0-9] Km\. A6 - Evry - 4 km$", shown(0))
-                Assert.Matches("^BOUCHON: A [0-9]+\.[0-9] Km\. N104 - Lisses - 1 km$", shown(2))
-                Assert.Matches("^ACCIDENT: A [0-9]+\.[0-9] Km\. N7 - Sud - Accident$", shown(3))
-                ' The accident that has ended is passed over: the text stays.
-                Assert.Equal(shown(3), shown(4))
-                Assert.Matches("^ACCIDENT: A [0-9]+\.[0-9] Km\. N118 - Sud - Accident$", shown(5))
+        Driving(Sub(cockpit)
+            GLOBAL_COLLECTE_TRAFIC = 20
+            cockpit.thread_collecte_bis()
+            Assert.Equal(3, GLOBAL_BOUCHON_NUMBER)
+            Assert.Equal(3, GLOBAL_ACCIDENT_NUMBER)
+            GLOBAL_INDICE_BOUCHON_TICKER = 0
+            GLOBAL_INDICE_ACCIDENT_TICKER = 0
+            Dim shown As New List(Of String)
+            For i As Integer = 1 To 6
+                cockpit.Panel3.Left = -cockpit.Panel3.Width
+                Tick(cockpit.MyTickerTimer)
+                shown.Add(cockpit.Label35.Text & ": " & cockpit.Label21.Text)
+            Next
+            Assert.Matches("^BOUCHON: A [0-9]+\.[0-9] Km\. A6 - Evry - 4 km$", shown(0))
+            Assert.Matches("^BOUCHON: A [0-9]+\.[0-9] Km\. N104 - Lisses - 1 km$", shown(2))
+            Assert.Matches("^ACCIDENT: A [0-9]+\.[0-9] Km\. N7 - Sud - Accident$", shown(3))
+            ' The accident that has ended is passed over: the text stays.
+            Assert.Equal(shown(3), shown(4))
+            Assert.Matches("^ACCIDENT: A [0-9]+\.[0-9] Km\. N118 - Sud - Accident$", shown(5))
 
-                Dim traffic As New Form8
-                traffic.Show()
-                Assert.Equal(3, traffic.ListBox5.Items.Count)
-                traffic.ListBox5.SelectedIndex = 0
-                Assert.True(traffic.Panel1.Visible)
-                Assert.Equal("A6", traffic.LAB_AXE.Text)
-                traffic.ListBox1.SelectedIndex = 0
-                Assert.Equal("N7", traffic.LAB_ROUTE.Text)
-                Assert.Equal("", traffic.LAB_STOP_EVT.Text)
-            Finally
-                cockpit.StopGPS()
-            End Try
-        End Using
+            Dim traffic As New Form8
+            traffic.Show()
+            Assert.Equal(3, traffic.ListBox5.Items.Count)
+            traffic.ListBox5.SelectedIndex = 0
+            Assert.True(traffic.Panel1.Visible)
+            Assert.Equal("A6", traffic.LAB_AXE.Text)
+            traffic.ListBox1.SelectedIndex = 0
+            Assert.Equal("N7", traffic.LAB_ROUTE.Text)
+            Assert.Equal("", traffic.LAB_STOP_EVT.Text)
+        End Sub)
     End Sub
 
     <Fact>
     Public Sub UsersAheadStarsAndVisibilityComeFromTheServer()
-        Using New GpsStandIn(Nothing, 1000)
-            Dim key As String = NewAccount()
-            Dim cockpit As Form1 = StartCockpit(key)
-            Try
-                GLOBAL_MOBBYSTARS = ""
-                GLOBAL_UPD_PARAM = False
-                GLOBAL_MAP_MOBBY = "NON"
-                GLOBAL_COLLECTE_SENTINEL = 5
-                cockpit.GLOBAL_FILE_ATTENTE.Items.Add("UPD_FIX,48.69,2.375,100,160,2026-12-16 9:5:3")
-                SendQueued(cockpit)
-                Assert.Equal("0", GLOBAL_MOBBYSTARS)
-                GLOBAL_MOBBYSTARS = ""
-                cockpit.Thread_collecte_generale()
-                Assert.Equal("1", GLOBAL_MOBBYSTARS)
-                Assert.True(GLOBAL_UPD_PARAM)
-                Assert.Matches("^[1-9][0-9]*,[0-9]+\.[0-9]$", GLOBAL_LAB_SENTINEL)
-                Dim ahead As String() = GLOBAL_LAB_SENTINEL.Split(","c)
+        Driving(Sub(cockpit)
+            GLOBAL_MOBBYSTARS = ""
+            GLOBAL_UPD_PARAM = False
+            GLOBAL_MAP_MOBBY = "NON"
+            GLOBAL_COLLECTE_SENTINEL = 5
+            cockpit.GLOBAL_FILE_ATTENTE.Items.Add("UPD_FIX,48.69,2.375,100,160,2026-12-16 9:5:3")
+            SendQueued(cockpit)
+            Assert.Equal("0", GLOBAL_MOBBYSTARS)
+            GLOBAL_MOBBYSTARS = ""
+            cockpit.Thread_collecte_generale()
+            Assert.Equal("1", GLOBAL_MOBBYSTARS)
+            Assert.True(GLOBAL_UPD_PARAM)
+            Assert.Matches("^[1-9][0-9]*,[0-9]+\.[0-9]$", GLOBAL_LAB_SENTINEL)
+            Dim ahead As String() = GLOBAL_LAB_SENTINEL.Split(","c)
 
-                GLOBAL_VOIE = "A6"
-                Tick(cockpit.Aff_sentinel)
-                Assert.Equal(ahead(0), cockpit.Label44.Text)
-                Tick(cockpit.affiche_sentinel)
-                Dim first As String = GLOBAL_MESSAGE_FORWARD
-                Tick(cockpit.affiche_sentinel)
-                Assert.Equal(New String() {ahead(0), ahead(1) & " km"}.OrderBy(Function(s) s), New String() {first, GLOBAL_MESSAGE_FORWARD}.OrderBy(Function(s) s))
+            GLOBAL_VOIE = "A6"
+            Tick(cockpit.Aff_sentinel)
+            Assert.Equal(ahead(0), cockpit.Label44.Text)
+            Tick(cockpit.affiche_sentinel)
+            Dim first As String = GLOBAL_MESSAGE_FORWARD
+            Tick(cockpit.affiche_sentinel)
+            Assert.Equal(New String() {ahead(0), ahead(1) & " km"}.OrderBy(Function(s) s), New String() {first, GLOBAL_MESSAGE_FORWARD}.OrderBy(Function(s) s))
 
-                ' Invisible now: its position is no longer served to the others.
-                cockpit.GLOBAL_FILE_ATTENTE.Items.Add("UPD_POS,48.6999,2.3701,100,160,2026-12-16 9:5:33")
-                SendQueued(cockpit)
-                Assert.Equal("", GLOBAL_SLUG_UPD_POS)
-                Assert.DoesNotContain("48.6999,2.3701,", Ask(httplink4 & "48.70&lon=2.37&key=u-0002"))
-            Finally
-                cockpit.StopGPS()
-            End Try
-        End Using
+            ' Invisible now: its position is no longer served to the others.
+            cockpit.GLOBAL_FILE_ATTENTE.Items.Add("UPD_POS,48.6999,2.3701,100,160,2026-12-16 9:5:33")
+            SendQueued(cockpit)
+            Assert.Equal("", GLOBAL_SLUG_UPD_POS)
+            Assert.DoesNotContain("48.6999,2.3701,", Ask(httplink4 & "48.70&lon=2.37&key=u-0002"))
+        End Sub)
     End Sub
 
     <Fact>
