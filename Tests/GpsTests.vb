@@ -37,8 +37,7 @@ Public Class GpsTests
     <Fact>
     Public Sub Form5FindsTheReceiverAndButton2KeepsItsPort()
         WriteSettings("UserName", "jean", "Portname", "COM1:")
-        ' Sentences arrive all the time, as from a receiver that fills its line: the scan is short.
-        Using New GpsStandIn(Nothing, 5)
+        Using New GpsStandIn(Nothing, 1000)
             Dim detection As Form5 = Global.PellaTia.My.MyProject.Forms.Form5
             detection.Show()
             Click(detection.Button1)

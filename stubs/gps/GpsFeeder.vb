@@ -1,6 +1,6 @@
 ' GPS receiver stand-in (a device). Writes to the feeder end of a pseudo-terminal pair, once a
-' period, the GPRMC and GPGSV sentences of a receiver in a vehicle driven along a route read
-' from a data file; each sentence pair stands for one second of driving. After the last point
+' period, the GPRMC sentence of a receiver in a vehicle driven along a route read from a data
+' file, and the GPGSV sentences between them; each period stands for one second of driving. After the last point
 ' the vehicle drives back to the first.
 ' Usage: GpsFeeder <feeder end> <route file> [period in ms, 1000 by default]
 ' Route file: one point a line, "latitude;longitude;speed in km/h" with a point as decimal
@@ -39,9 +39,14 @@ Module GpsFeeder
                 Dim longitude As Double = start.Longitude + (finish.Longitude - start.Longitude) * fraction
                 Dim now As DateTime = DateTime.UtcNow
                 Send(port, Rmc(now, latitude, longitude, start.Speed, Bearing(start, finish), start.Valid))
-                Send(port, Gsv(now, 1))
-                Send(port, Gsv(now, 2))
-                Thread.Sleep(period)
+                ' Between two fixes the satellites are reported every 20 ms: the line is never
+                ' quiet for long, as with a receiver that fills it.
+                Dim clock As Diagnostics.Stopwatch = Diagnostics.Stopwatch.StartNew()
+                Do
+                    Send(port, Gsv(now, 1))
+                    Send(port, Gsv(now, 2))
+                    Thread.Sleep(Math.Min(20, period))
+                Loop While clock.ElapsedMilliseconds < period
                 travelled += start.Speed / 3.6
                 While travelled >= length
                     travelled -= length
