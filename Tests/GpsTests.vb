@@ -59,39 +59,29 @@ Public Class GpsTests
 
     <Fact>
     Public Sub TheCockpitShowsTheRouteReceived()
-        Using New GpsStandIn()
-            Dim cockpit As Form1 = StartCockpit()
-            Try
-                Pump(6, Function() cockpit.LAB_cockpit.Text = "109" AndAlso cockpit.Label23.Text = "08")
-                Assert.StartsWith("48,", cockpit.LAB_Latitude.Text)
-                Assert.StartsWith("2,", cockpit.LAB_Longitude.Text)
-                Assert.Equal("109", cockpit.LAB_cockpit.Text)
-                Assert.Equal("162", cockpit.LAB_Angle.Text)
-                Assert.Equal("08", cockpit.Label23.Text)
-                Assert.Equal(Color.Lime, cockpit.PAN_Alerte.BackColor)
-                Assert.StartsWith("GP", CStr(cockpit.ListBox1.SelectedItem))
-                Assert.True(cockpit.Thread_Collecte.Enabled)
-            Finally
-                cockpit.StopGPS()
-            End Try
-        End Using
+        Driving(Sub(cockpit)
+            Pump(6, Function() cockpit.LAB_cockpit.Text = "109" AndAlso cockpit.Label23.Text = "08")
+            Assert.StartsWith("48,", cockpit.LAB_Latitude.Text)
+            Assert.StartsWith("2,", cockpit.LAB_Longitude.Text)
+            Assert.Equal("109", cockpit.LAB_cockpit.Text)
+            Assert.Equal("162", cockpit.LAB_Angle.Text)
+            Assert.Equal("08", cockpit.Label23.Text)
+            Assert.Equal(Color.Lime, cockpit.PAN_Alerte.BackColor)
+            Assert.StartsWith("GP", CStr(cockpit.ListBox1.SelectedItem))
+            Assert.True(cockpit.Thread_Collecte.Enabled)
+        End Sub, Nothing, 200)
     End Sub
 
     <Fact>
     Public Sub WithoutAFixTheAlertTurnsRedAndCollectionStops()
         Dim tunnel As String = System.IO.Path.GetTempFileName()
         File.WriteAllLines(tunnel, New String() {"48.6200;2.4300;90;V", "48.6180;2.4340;90;V"})
-        Using New GpsStandIn(tunnel)
-            Dim cockpit As Form1 = StartCockpit()
-            Try
-                Pump(4, Function() cockpit.PAN_Alerte.BackColor = Color.Red)
-                Assert.Equal(Color.Red, cockpit.PAN_Alerte.BackColor)
-                Assert.False(cockpit.Thread_Collecte.Enabled)
-                Assert.False(cockpit.cherche_radar.Enabled)
-            Finally
-                cockpit.StopGPS()
-            End Try
-        End Using
+        Driving(Sub(cockpit)
+            Pump(4, Function() cockpit.PAN_Alerte.BackColor = Color.Red)
+            Assert.Equal(Color.Red, cockpit.PAN_Alerte.BackColor)
+            Assert.False(cockpit.Thread_Collecte.Enabled)
+            Assert.False(cockpit.cherche_radar.Enabled)
+        End Sub, tunnel, 200)
         File.Delete(tunnel)
     End Sub
 
@@ -110,20 +100,15 @@ Public Class GpsTests
 
     <Fact>
     Public Sub EveryThirtyValidFramesAPositionIsQueued()
-        Using New GpsStandIn(Nothing, 100)
-            Dim cockpit As Form1 = StartCockpit()
-            Try
-                Pump(12, Function() cockpit.GLOBAL_FILE_ATTENTE.Items.Count > 0)
-                Dim fields As String() = CStr(cockpit.GLOBAL_FILE_ATTENTE.Items(0)).Split(","c)
-                Assert.Equal("UPD_POS", fields(0))
-                Assert.StartsWith("48.", fields(1))
-                Assert.StartsWith("2.", fields(2))
-                Assert.Equal(6, fields.Length)
-                Assert.Equal("1", cockpit.Label5.Text)
-            Finally
-                cockpit.StopGPS()
-            End Try
-        End Using
+        Driving(Sub(cockpit)
+            Pump(12, Function() cockpit.GLOBAL_FILE_ATTENTE.Items.Count > 0)
+            Dim fields As String() = CStr(cockpit.GLOBAL_FILE_ATTENTE.Items(0)).Split(","c)
+            Assert.Equal("UPD_POS", fields(0))
+            Assert.StartsWith("48.", fields(1))
+            Assert.StartsWith("2.", fields(2))
+            Assert.Equal(6, fields.Length)
+            Assert.Equal("1", cockpit.Label5.Text)
+        End Sub, Nothing, 100)
     End Sub
 
     <Fact>
