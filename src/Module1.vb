@@ -131,14 +131,14 @@ Module Module1
     Public httplink15 As String = SERVEUR & "account?email="
     Public httplink20 As String = SERVEUR & "reverse?lat="
 
+    Public Declare Unicode Function PlaySound Lib "coredll.dll" (<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPWStr)> ByVal pszSound As String, ByVal hmod As IntPtr, ByVal fdwSound As Integer) As Boolean
+
     ''' <summary>
-    ''' Plays a WAV file; a missing file or any playback failure is ignored.
+    ''' Plays a WAV file on the device's speaker (flags are PlaySound's SND_* flags); any failure is ignored.
     ''' </summary>
     Public Sub SafePlay(ByVal file As String, ByVal flags As Integer)
         Try
-            Dim player As New System.Media.SoundPlayer(file)
-            player.Load()
-            player.Play()
+            PlaySound(file, IntPtr.Zero, flags)
         Catch
         End Try
     End Sub

@@ -2,8 +2,9 @@
  * Stand-in for coredll.dll, the system library of the Windows CE device. Mono loads it as
  * libcoredll.so from the program's folder. It holds only the calls the program makes: the
  * battery read from this machine's /sys/class/power_supply, the power requirement of the
- * backlight, one vibrator (notification LED) whose state changes are printed on stderr, the idle
- * timer, and LocalAlloc, LocalFree and auto-reset events for the tile downloader.
+ * backlight, one vibrator (notification LED) whose state changes are printed on stderr, the
+ * speaker (PlaySound plays nothing here: it prints the sound it is asked to play on stderr), the
+ * idle timer, and LocalAlloc, LocalFree and auto-reset events for the tile downloader.
  */
 #include <dirent.h>
 #include <errno.h>
@@ -104,6 +105,37 @@ int NLedSetDevice(uint32_t id, NLED_SETTINGS_INFO *settings)
 }
 
 void SystemIdleTimerReset(void) {}
+
+/* The speaker: names the sound on stderr, a device path's backslashes read as slashes. The flags
+ * (SND_*) change nothing here. FALSE when the file cannot be read. */
+int PlaySound(const uint16_t *sound, void *module, uint32_t flags)
+{
+    char file[1024];
+    size_t n = 0;
+    (void)module; (void)flags;
+    if (!sound) return 1;           /* no sound: nothing is playing */
+    for (; *sound && n + 4 < sizeof file; sound++) {
+        uint32_t c = *sound;
+        if (c >= 0xD800 && c < 0xDC00 && sound[1] >= 0xDC00 && sound[1] < 0xE000)
+            c = 0x10000 + ((c - 0xD800) << 10) + (*++sound - 0xDC00);
+        if (c == '\\') c = '/';
+        if (c < 0x80) file[n++] = (char)c;
+        else if (c < 0x800) { file[n++] = (char)(0xC0 | c >> 6); file[n++] = (char)(0x80 | (c & 0x3F)); }
+        else if (c < 0x10000) {
+            file[n++] = (char)(0xE0 | c >> 12); file[n++] = (char)(0x80 | ((c >> 6) & 0x3F));
+            file[n++] = (char)(0x80 | (c & 0x3F));
+        } else {
+            file[n++] = (char)(0xF0 | c >> 18); file[n++] = (char)(0x80 | ((c >> 12) & 0x3F));
+            file[n++] = (char)(0x80 | ((c >> 6) & 0x3F)); file[n++] = (char)(0x80 | (c & 0x3F));
+        }
+    }
+    file[n] = 0;
+    FILE *f = fopen(file, "rb");
+    if (!f) return 0;
+    fclose(f);
+    fprintf(stderr, "coredll: son %s\n", file);
+    return 1;
+}
 
 void *LocalAllocImpl(int flags, int size)
 {
