@@ -38,15 +38,17 @@ Module GpsFeeder
                 Dim latitude As Double = start.Latitude + (finish.Latitude - start.Latitude) * fraction
                 Dim longitude As Double = start.Longitude + (finish.Longitude - start.Longitude) * fraction
                 Dim now As DateTime = DateTime.UtcNow
-                Send(port, Rmc(now, latitude, longitude, start.Speed, Bearing(start, finish), start.Valid))
-                ' Between two fixes the satellites are reported every 20 ms: the line is never
-                ' quiet for long, as with a receiver that fills it.
                 Dim clock As Diagnostics.Stopwatch = Diagnostics.Stopwatch.StartNew()
-                Do
-                    Send(port, Gsv(now, 1))
-                    Send(port, Gsv(now, 2))
-                    Thread.Sleep(Math.Min(20, period))
-                Loop While clock.ElapsedMilliseconds < period
+                Send(port, Rmc(now, latitude, longitude, start.Speed, Bearing(start, finish), start.Valid))
+                ' Between two fixes the satellites are reported, one message after the other, for
+                ' as long as the period leaves the line room for one (about 75 ms each): the line
+                ' is never quiet for long, as with a receiver that fills it.
+                Dim message As Integer = 1
+                Do While clock.ElapsedMilliseconds + 80 < period
+                    Send(port, Gsv(now, message))
+                    message = 3 - message
+                Loop
+                Thread.Sleep(Math.Max(0, period - CInt(clock.ElapsedMilliseconds)))
                 travelled += start.Speed / 3.6
                 While travelled >= length
                     travelled -= length
@@ -128,7 +130,11 @@ Module GpsFeeder
         Return String.Join(",", fields)
     End Function
 
-    ''' <summary>Sends "$body*checksum" and CR LF; the checksum is the XOR of the body's characters.</summary>
+    ''' <summary>
+    ''' Sends "$body*checksum" and CR LF, the checksum being the XOR of the body's characters, then
+    ''' waits as long as a 9600-baud line takes to carry it (960 characters a second), so the
+    ''' program never reads a backlog that a faster writer would leave.
+    ''' </summary>
     Private Sub Send(ByVal port As Stream, ByVal body As String)
         Dim checksum As Integer = 0
         For Each c As Char In body
@@ -137,6 +143,7 @@ Module GpsFeeder
         Dim bytes As Byte() = Encoding.ASCII.GetBytes("$" & body & "*" & checksum.ToString("X2") & vbCrLf)
         port.Write(bytes, 0, bytes.Length)
         port.Flush()
+        Thread.Sleep(bytes.Length * 1000 \ 960)
     End Sub
 
 End Module
