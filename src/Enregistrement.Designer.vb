@@ -119,6 +119,7 @@ Partial Class Enregistrement
         '
         'Button1
         '
+        Me.Button1.BackColor = System.Drawing.SystemColors.Control
         Me.Button1.Location = New System.Drawing.Point(4, 156)
         Me.Button1.Name = "Button1"
         Me.Button1.Size = New System.Drawing.Size(231, 26)
@@ -234,6 +235,7 @@ Partial Class Enregistrement
         '
         'Button4
         '
+        Me.Button4.BackColor = System.Drawing.SystemColors.Control
         Me.Button4.Location = New System.Drawing.Point(12, 124)
         Me.Button4.Name = "Button4"
         Me.Button4.Size = New System.Drawing.Size(214, 30)
@@ -249,6 +251,7 @@ Partial Class Enregistrement
         '
         'Button2
         '
+        Me.Button2.BackColor = System.Drawing.SystemColors.Control
         Me.Button2.Location = New System.Drawing.Point(20, 20)
         Me.Button2.Name = "Button2"
         Me.Button2.Size = New System.Drawing.Size(197, 74)
@@ -257,6 +260,7 @@ Partial Class Enregistrement
         '
         'Button3
         '
+        Me.Button3.BackColor = System.Drawing.SystemColors.Control
         Me.Button3.Location = New System.Drawing.Point(21, 110)
         Me.Button3.Name = "Button3"
         Me.Button3.Size = New System.Drawing.Size(195, 81)

@@ -29,8 +29,10 @@ Public Class Form4
         MenuItem1.Text = "Quitter"
         mainMenu1.MenuItems.Add(MenuItem1)
         Me.Menu = mainMenu1
+        BOU_Plus.BackColor = SystemColors.Control
         BOU_Plus.Text = "+"
         BOU_Plus.SetBounds(200, 4, 36, 30)
+        BOU_Moins.BackColor = SystemColors.Control
         BOU_Moins.Text = "-"
         BOU_Moins.SetBounds(200, 38, 36, 30)
         Me.Controls.AddRange(New Control() {BOU_Plus, BOU_Moins})
