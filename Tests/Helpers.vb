@@ -106,6 +106,28 @@ Public Module Helpers
         settings.SaveXmlCurrentConfiguration(Nothing, "AppSettings.xml")
     End Sub
 
+    ''' <summary>
+    ''' Stops the timers of a form's designer and its GPS, which outlive the disposed form, and
+    ''' disposes it.
+    ''' </summary>
+    Public Sub Silence(ByVal form As Form)
+        For Each field As FieldInfo In form.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance)
+            Dim value As Object = field.GetValue(form)
+            If TypeOf value Is System.Windows.Forms.Timer Then CType(value, System.Windows.Forms.Timer).Enabled = False
+            If TypeOf value Is PellaTia.ClassGPS Then CType(value, PellaTia.ClassGPS).Stop()
+        Next
+        form.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' The program started again once the cockpit has quit: the closed cockpit, which the new
+    ''' default instance replaces, is silenced first.
+    ''' </summary>
+    Public Function StartAgain(ByVal closed As PellaTia.Form1) As PellaTia.Form1
+        Silence(closed)
+        Return Global.PellaTia.My.MyProject.Forms.Form1
+    End Function
+
     Public Sub FreshStart()
         CultureInfo.DefaultThreadCurrentCulture = New CultureInfo("fr-FR")
         Thread.CurrentThread.CurrentCulture = CultureInfo.DefaultThreadCurrentCulture
@@ -121,14 +143,7 @@ Public Module Helpers
         Dim forms As Object = Global.PellaTia.My.MyProject.Forms
         open.Add(CType(forms.GetType().GetField("m_Form1").GetValue(forms), Form))
         For Each form As Form In open
-            If form Is Nothing Then Continue For
-            ' The designers' timers and the GPS outlive a disposed form: stop them.
-            For Each field As FieldInfo In form.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance)
-                Dim value As Object = field.GetValue(form)
-                If TypeOf value Is System.Windows.Forms.Timer Then CType(value, System.Windows.Forms.Timer).Enabled = False
-                If TypeOf value Is PellaTia.ClassGPS Then CType(value, PellaTia.ClassGPS).Stop()
-            Next
-            form.Dispose()
+            If form IsNot Nothing Then Silence(form)
         Next
         Global.PellaTia.My.MyProject.Forms.Form1 = Nothing
         Global.PellaTia.My.MyProject.Forms.Form5 = Nothing

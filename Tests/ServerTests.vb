@@ -324,7 +324,7 @@ Public Class ServerTests
         Click(cockpit.PictureBox30)
         Assert.Equal(2, File.ReadAllLines("FlePellatia.evt").Length)
 
-        Dim nextStart As Form1 = Global.PellaTia.My.MyProject.Forms.Form1
+        Dim nextStart As Form1 = StartAgain(cockpit)
         nextStart.MyTickerTimer.Enabled = False
         nextStart.Show()
         Assert.Equal(New Object() {"UPD_POS,48.6,2.4,90,160,2026-12-16 9:5:3", "UPD_RAD,48.61,2.41,90,160,2026-12-16 9:6:3"}, nextStart.GLOBAL_FILE_ATTENTE.Items.Cast(Of Object)().ToArray())

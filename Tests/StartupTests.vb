@@ -56,7 +56,7 @@ Public Class StartupTests
         Assert.True(cockpit.IsDisposed)
         Assert.EndsWith("</gpx>", File.ReadAllText("Pellatia.gpx").Trim())
 
-        Dim nextStart As Form1 = Global.PellaTia.My.MyProject.Forms.Form1
+        Dim nextStart As Form1 = StartAgain(cockpit)
         Assert.NotSame(cockpit, nextStart)
         Assert.Equal(New Object() {radarLine}, nextStart.ListBox3.Items.Cast(Of Object)().ToArray())
         Assert.False(File.Exists("ProxRad.dat"))
