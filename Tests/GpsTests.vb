@@ -49,6 +49,22 @@ Public Class GpsTests
     End Sub
 
     <Fact>
+    Public Sub TheSettingsScreenKeepsThePortFoundByItsDetection()
+        WriteSettings("UserName", "jean", "Angle", "30")
+        Dim screen As New Parametrage
+        screen.Show()
+        Using New GpsStandIn(Nothing, 1000)
+            Click(screen.BOU_Recepteur)
+            Dim detection As Form5 = Global.PellaTia.My.MyProject.Forms.Form5
+            Click(detection.Button1)
+            Click(detection.Button2)
+        End Using
+        Click(screen.BOU_Enregistrer)
+        screen.Close()
+        Assert.Equal(GpsStandIn.Port, New MyAppSettings(Nothing, "AppSettings.xml").Portname)
+    End Sub
+
+    <Fact>
     Public Sub Form5SaysSoWhenNoReceiverAnswers()
         Dim detection As Form5 = Global.PellaTia.My.MyProject.Forms.Form5
         detection.Show()

@@ -43,6 +43,10 @@ Public Class Form5
         Dim settings As New MyAppSettings(Nothing, "AppSettings.xml")
         settings.Portname = GLOBAL_PORT_NAME
         settings.SaveXmlCurrentConfiguration(Nothing, "AppSettings.xml")
+        ' L'ecran des parametres ouvert enregistrera ce port avec les siens
+        For Each ecran As Form In Application.OpenForms
+            If TypeOf ecran Is Parametrage Then ecran.Controls("Portname").Text = GLOBAL_PORT_NAME
+        Next
         Label1.Text = "Port " & GLOBAL_PORT_NAME & " enregistré. Il sera utilisé au prochain démarrage."
         Label2.Visible = False
         Button2.Visible = False
