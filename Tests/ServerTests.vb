@@ -45,14 +45,14 @@ Public Class ServerTests
         Assert.True(screen.Panel1.Visible)
         Click(screen.Button1)
         Assert.Equal("Username ne peut être vide", screen.TXT_MESSAGE.Text)
-        screen.TXT_USERNAME.Text = "jean"
-        screen.TXT_PASSWORD.Text = "secret"
+        screen.TXT_USERNAME.Text = "Jean & Fils"
+        screen.TXT_PASSWORD.Text = "se&cret=1"
         screen.TXT_Email.Text = email
         screen.COMBO_PAYS.SelectedItem = "France"
         Click(screen.Button1)
         Assert.StartsWith("Enregistrement réussi", screen.TXT_MESSAGE.Text)
         Dim settings As New MyAppSettings(Nothing, "AppSettings.xml")
-        Assert.Equal("jean", settings.UserName)
+        Assert.Equal("Jean & Fils", settings.UserName)
         Assert.Equal(screen.TXT_KEY.Text, settings.key)
         Assert.Equal("France", settings.Pays)
 
@@ -63,6 +63,14 @@ Public Class ServerTests
         again.COMBO_PAYS.SelectedItem = "Belgique"
         Click(again.Button1)
         Assert.Equal("Email déjà utilisé.", again.TXT_MESSAGE.Text)
+
+        ' The server keeps the name and the password as they were typed.
+        Dim link As New Enregistrement
+        link.TXT_MAIL1.Text = email
+        link.TXT_MDP1.Text = "se&cret=1"
+        Click(link.Button4)
+        Assert.StartsWith("Raccordement réussi", link.TXT_MESSAGE2.Text)
+        Assert.Equal("Jean & Fils", New MyAppSettings(Nothing, "AppSettings.xml").UserName)
     End Sub
 
     <Fact>

@@ -86,7 +86,7 @@ Public Class Enregistrement
         TXT_MESSAGE.Refresh()
 
         Dim url As String
-        url = (httplink8 & TXT_USERNAME.Text & "&password=" & TXT_PASSWORD.Text & "&email=" & TXT_Email.Text & "&key=" & valeur.ToString & "&country=" & COMBO_PAYS.SelectedItem.ToString)
+        url = (httplink8 & Uri.EscapeDataString(TXT_USERNAME.Text) & "&password=" & Uri.EscapeDataString(TXT_PASSWORD.Text) & "&email=" & Uri.EscapeDataString(TXT_Email.Text) & "&key=" & valeur.ToString & "&country=" & Uri.EscapeDataString(COMBO_PAYS.SelectedItem.ToString))
 
         'directly connects to url and throws an error if connection is not established
         Dim sr As StreamReader
@@ -186,7 +186,7 @@ Public Class Enregistrement
         TXT_MESSAGE2.Refresh()
 
         Dim url As String
-        url = (httplink15 & TXT_MAIL1.Text & "&password=" & TXT_MDP1.Text)
+        url = (httplink15 & Uri.EscapeDataString(TXT_MAIL1.Text) & "&password=" & Uri.EscapeDataString(TXT_MDP1.Text))
 
         'directly connects to url and throws an error if connection is not established
         Dim sr As StreamReader
@@ -214,10 +214,13 @@ Public Class Enregistrement
                         TXT_MESSAGE2.Text = "Ce compte n'existe pas ou mot de passe erroné."
                         Button4.Enabled = True
                         TXT_MESSAGE2.Refresh()
+                        hwrp.Close()
                         Exit Sub
                     ElseIf InStr(strLine, "ERROR_UPD") Then
                         TXT_MESSAGE2.Text = "Enregistrement impossible. Essayer plus tard ou contacter le support"
                         TXT_MESSAGE2.Refresh()
+                        Button4.Enabled = True
+                        hwrp.Close()
                         Exit Sub
                     End If
                     Dim valeurs As String() = strLine.Split(","c)
