@@ -128,6 +128,27 @@ Public Class GpsTests
     End Sub
 
     <Fact>
+    Public Sub ASentenceSplitAcrossTwoReadsIsKept()
+        WriteSettings("UserName", "jean", "Portname", GpsStandIn.Port)
+        GLOBAL_PORT_NAME = GpsStandIn.Port
+        Using line As New ReceiverLine()
+            Dim gps As New ClassGPS
+            Dim fixes As New List(Of ClassGPS.InfoRMC)
+            AddHandler gps.NewInfoRMC, Sub(info) fixes.Add(info)
+            gps.Start()
+            Dim sentence As String = ReceiverLine.Sentence("GPRMC,120000.00,A,4807.0380,N,01131.0000,E,10.4,89.6,161226,,")
+            For Each part As String In {sentence.Substring(0, 30), sentence.Substring(30)}
+                line.Send(part)
+                Threading.Thread.Sleep(300)
+                CallPrivate(gps, "pTimer_Tick", gps, EventArgs.Empty)
+            Next
+            gps.Stop()
+            Assert.Equal(1, fixes.Count)
+            Assert.Equal(48.1172, fixes(0).Latitude, 3)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CheckTrameKeepsOnlySentencesWithTheirChecksum()
         Dim gps As New ClassGPS
         Dim body As String = "GPGSV,2,1,08,05,24,054,30,08,33,099,32,11,42,144,34,14,51,189,36"
@@ -147,6 +168,10 @@ Public Class GpsTests
         Assert.Equal(19.0, info.Vitesse)
         Assert.Equal(90.0, info.Angle)
         Assert.Equal("A", info.Alerte)
+        ' Three decimals of minutes, which the pattern accepts, are read as four.
+        info = New ClassGPS.InfoRMC("GPRMC,120000.00,A,4807.038,N,01131.000,E,10.4,89.6,161226,,")
+        Assert.Equal(48.1172, info.Latitude, 3)
+        Assert.Equal(11.5167, info.Longitude, 3)
         Assert.Throws(Of ArgumentException)(Function() New ClassGPS.InfoRMC("GPGGA,120000.00,A,3345.1234,S,07030.5678,W,10.4,89.6,161226,,"))
     End Sub
 

@@ -186,3 +186,48 @@ Public Class GpsStandIn
     End Sub
 
 End Class
+
+''' <summary>
+''' A receiver's serial line with the test at its far end: socat's pseudo-terminal pair, the
+''' program's end linked at GpsStandIn.Port; what the test sends arrives there as the receiver's.
+''' </summary>
+Public Class ReceiverLine
+    Implements IDisposable
+
+    Private ReadOnly pair As Process
+    Private ReadOnly feeder As FileStream
+
+    Public Sub New()
+        Dim feederEnd As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), Guid.NewGuid().ToString())
+        pair = Process.Start("socat", String.Format("pty,raw,echo=0,link={0} pty,raw,echo=0,link={1}", GpsStandIn.Port, feederEnd))
+        Pump(5, Function() File.Exists(GpsStandIn.Port) AndAlso File.Exists(feederEnd))
+        feeder = New FileStream(feederEnd, FileMode.Open, FileAccess.Write)
+    End Sub
+
+    ''' <summary>"$body*checksum" and CR LF, as a receiver writes a sentence.</summary>
+    Public Shared Function Sentence(ByVal body As String) As String
+        Dim checksum As Integer = 0
+        For Each c As Char In body
+            checksum = checksum Xor AscW(c)
+        Next
+        Return "$" & body & "*" & checksum.ToString("X2") & vbCrLf
+    End Function
+
+    Public Sub Send(ByVal text As String)
+        SyncLock feeder
+            If Not feeder.CanWrite Then Return
+            Dim bytes As Byte() = System.Text.Encoding.ASCII.GetBytes(text)
+            feeder.Write(bytes, 0, bytes.Length)
+            feeder.Flush()
+        End SyncLock
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        SyncLock feeder
+            feeder.Dispose()
+        End SyncLock
+        Process.Start("kill", "-TERM " & pair.Id).WaitForExit()
+        pair.WaitForExit(5000)
+    End Sub
+
+End Class

@@ -84,12 +84,13 @@ Public Class ClassGPS
             End If
 
             ' The latitude is ddmm.mmmm. For "4807.0380": 48 degrees, 7 minutes, 380*6/1000 = 2.28
-            ' rounded to 2 seconds, giving about 48.1172.
+            ' rounded to 2 seconds, giving about 48.1172. Three decimals are read as four: "4807.038"
+            ' gives the same.
             If wTabTrame(3) Like "####.######" OrElse wTabTrame(3) Like "####.#####" OrElse wTabTrame(3) Like "####.####" OrElse wTabTrame(3) Like "####.###" Then
                 If wTabTrame(4) = "N" OrElse wTabTrame(4) = "S" Then
                     wHour = Int32.Parse(wTabTrame(3).Substring(0, 2))
                     wMin = Int32.Parse(wTabTrame(3).Substring(2, 2))
-                    wSec = CInt((Int32.Parse(wTabTrame(3).Substring(5, 4)) * 6) / 1000)
+                    wSec = CInt((Int32.Parse(wTabTrame(3).PadRight(9, "0"c).Substring(5, 4)) * 6) / 1000)
                     Latitude = ToUnit(wHour, wMin, wSec)
                     ' South is stored as a negative latitude.
                     If wTabTrame(4) = "S" Then Latitude = -Latitude
@@ -101,7 +102,7 @@ Public Class ClassGPS
                 If wTabTrame(6) = "E" OrElse wTabTrame(6) = "W" Then
                     wHour = Int32.Parse(wTabTrame(5).Substring(0, 3))
                     wMin = Int32.Parse(wTabTrame(5).Substring(3, 2))
-                    wSec = CInt((Int32.Parse(wTabTrame(5).Substring(6, 4)) * 6) / 1000)
+                    wSec = CInt((Int32.Parse(wTabTrame(5).PadRight(10, "0"c).Substring(6, 4)) * 6) / 1000)
                     Longitude = ToUnit(wHour, wMin, wSec)
                     ' West is stored as a negative longitude.
                     If wTabTrame(6) = "W" Then Longitude = -Longitude
@@ -136,7 +137,8 @@ Public Class ClassGPS
 
             wTabTrame = wTrame.Split(",")
 
-            If wTabTrame.Length < 12 Then Throw New ArgumentException()
+            ' One satellite block after the four header fields is the shortest valid message.
+            If wTabTrame.Length < 8 Then Throw New ArgumentException()
 
             If wTabTrame(0) <> "GPGSV" Then Throw New ArgumentException()
 
@@ -386,8 +388,8 @@ Public Class ClassGPS
         ' Received bytes are decoded as ASCII.
         Dim wByteArrayString As String = System.Text.Encoding.ASCII.GetString(b, 0, b.Length)
 
-        ' Each tick's input replaces the buffer.
-        pBuffer = wByteArrayString
+        ' Each tick's input follows what the last tick left after its last CR LF.
+        pBuffer = pBuffer & wByteArrayString
 
         If pBuffer = "" Then Exit Sub
 
@@ -397,7 +399,7 @@ Public Class ClassGPS
         Dim wInfoGSV As InfoGSV
         Dim wTrameType As String
         Do
-            ' Sentences are cut on CR LF; text after the last CR LF is not parsed in this tick.
+            ' Sentences are cut on CR LF; text after the last CR LF waits for the next tick.
             wIndex = pBuffer.IndexOf(Chr(13) & Chr(10))
             If wIndex = -1 Then Exit Do
             wTrame = pBuffer.Substring(0, wIndex)
@@ -413,6 +415,7 @@ Public Class ClassGPS
 
                 Select Case wTrameType
                     Case "GPRMC,"
+                        wInfoRMC = Nothing
                         Try
                             wInfoRMC = New InfoRMC(wTrame)
                         Catch
@@ -421,6 +424,7 @@ Public Class ClassGPS
                             RaiseEvent NewInfoRMC(wInfoRMC)
                         End If
                     Case "GPGSV,"
+                        wInfoGSV = Nothing
                         Try
                             wInfoGSV = New InfoGSV(wTrame)
                         Catch
