@@ -37,7 +37,8 @@ Public Class GpsTests
     <Fact>
     Public Sub Form5FindsTheReceiverAndButton2KeepsItsPort()
         WriteSettings("UserName", "jean", "Portname", "COM1:")
-        Using New GpsStandIn(Nothing, 1000)
+        ' A receiver that speaks once a second and is quiet in between.
+        Using line As New ReceiverLine(), feed As New Threading.Timer(Sub() line.Send(ReceiverLine.Sentence("GPRMC,120000.00,A,4807.0380,N,01131.0000,E,10.4,89.6,161226,,")), Nothing, 500, 1000)
             Dim detection As Form5 = Global.PellaTia.My.MyProject.Forms.Form5
             detection.Show()
             Click(detection.Button1)

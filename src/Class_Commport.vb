@@ -33,16 +33,20 @@ Public Class Class_Commport
                 Form5.Label1.Text = "Analyse du port COM :" & port_com
                 Form5.Label1.Refresh()
                 Dim i As Integer = 1
+                ' Listens about 10 s, the read timeout, for a receiver that sends once a second,
+                ' and stops at its first sentence.
                 Do
                     ' Mono's ReadExisting waits for data when none has arrived; Windows returns "".
                     If myPort.BytesToRead > 0 Then message_rec = message_rec & myPort.ReadExisting
                     If InStr(message_rec, "$") > 0 Then
                         result = message_rec
+                        Exit Do
                     End If
                     i = i + 1
                     If i > 10000 Then
                         Exit Do
                     End If
+                    Thread.Sleep(1)
                 Loop
                 If message_rec <> "" Then
                     If InStr(message_rec, "$") Then
