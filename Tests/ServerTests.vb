@@ -117,6 +117,10 @@ Public Class ServerTests
                      End Function)
             CallPrivate(cockpit, "Get_version")
             Assert.Equal("INFO : Une nouvelle version est disponible", cockpit.LAB_localisation.Text)
+            ' Compared part by part, whatever the number of digits.
+            IO.File.WriteAllText(System.IO.Path.Combine(data, "version.txt"), "10.0.0.0")
+            CallPrivate(cockpit, "Get_version")
+            Assert.Equal("INFO : Une nouvelle version est disponible", cockpit.LAB_localisation.Text)
         Finally
             httplink5 = usual
             newer.Kill()

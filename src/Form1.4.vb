@@ -578,23 +578,25 @@ Partial Public Class Form1
             End While
 
 
-            writeStream = New FileStream("version.txt", FileMode.OpenOrCreate, FileAccess.Write)
+            writeStream = New FileStream("version.txt", FileMode.Create, FileAccess.Write)
             writeStream.Write(buf, 0, count)
 
             ReadStream.Close()
+            Response.Close()
             writeStream.Close()
             '*****************************************************
             ' comparaison des versions
             '*****************************************************
             readStream_connect = New StreamReader("version.txt")
 
-            version = CInt(readStream_connect.ReadToEnd.Replace(".", "").Substring(0, 4))
+            version = readStream_connect.ReadToEnd.Trim
 
 
             readStream_connect.Close()
 
+            ' Compared part by part, so 1.10.0.0 is newer than 1.9.0.0.
             PellaTia.GLOBAL_LAB_Localisation = "Version  : " & myAssemblyName.Version.ToString
-            If version > CInt(myAssemblyName.Version.ToString.Replace(".", "")) Then
+            If New System.Version(version) > myAssemblyName.Version Then
                 PellaTia.GLOBAL_LAB_Localisation = "INFO : Une nouvelle version est disponible"
             End If
         Catch ex As SystemException
