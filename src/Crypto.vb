@@ -34,7 +34,7 @@ Public Class Crypto
         Dim bytes As Byte() = d.CreateDecryptor.TransformFinalBlock(bytesBuff, 0, bytesBuff.Length)
 
         strResult = Text.Encoding.ASCII.GetString(bytes, 0, bytes.Length)
-        Return System.Text.RegularExpressions.Regex.Replace(strResult, "[^A-Za-z0-9_.?,\s]", "")
+        Return System.Text.RegularExpressions.Regex.Replace(strResult, "[^\x20-\x7E\s]", "")
     End Function
 
     Private Shared Function ScrambleKey(ByVal v_strKey As String) As String

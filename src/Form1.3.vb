@@ -237,10 +237,10 @@ Partial Public Class Form1
 #Region "COLLECT POSITION VERS PELLATIA"
 
         If pGPS.IsRunning = True AndAlso GLOBAL_LAB_latitude <> 0 And GLOBAL_LAB_Longitude <> 0 Then
-            ' A position is sent only when latitude and longitude both differ from the last
+            ' A position is sent only when latitude or longitude differs from the last
             ' acknowledged send. Otherwise the pending record is dropped and the status is
             ' reported as up to date.
-            If GLOBAL_LAB_latitude <> GLOBAL_PREC_MAJ_latitude And GLOBAL_PREC_MAJ_Longitude <> GLOBAL_LAB_Longitude Then
+            If GLOBAL_LAB_latitude <> GLOBAL_PREC_MAJ_latitude Or GLOBAL_PREC_MAJ_Longitude <> GLOBAL_LAB_Longitude Then
 
                 ' Exit Sub leaves the whole method, so on this path the sentinel section
                 ' neither runs nor advances its counter for this call.

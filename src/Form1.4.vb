@@ -170,6 +170,8 @@ Partial Public Class Form1
 
                         reader = New StreamReader(Response.GetResponseStream)
 
+                        ' An error line from the server clears it.
+                        XmlOk = True
                         Do
                             res = reader.ReadLine
 
@@ -203,6 +205,7 @@ Partial Public Class Form1
 
                         Response.Close()
                         reader.Close()
+                        STATUS_MAJ_TRAFIC = XmlOk
 
                     Catch ex As Exception
                         STATUS_MAJ_TRAFIC = False
@@ -213,7 +216,6 @@ Partial Public Class Form1
                     GLOBAL_BOUCHON_NUMBER = max_limit_bouchon
                     GLOBAL_ACCIDENT_NUMBER = max_limit_accident
                     GLOBAL_COLLECTE_TRAFIC = 0
-                    STATUS_MAJ_TRAFIC = True
                 End If
             End If
         Else

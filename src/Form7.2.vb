@@ -9,7 +9,7 @@ Public Class Form7
 
         Dim response_str As String
         ' The button stays disabled while the blocking request runs. It is re-enabled on empty
-        ' input, on an OK line or on an exception, but not after a refusal.
+        ' input, on an OK line, on a failure or on an exception, but not once the credit is used.
         Button1.Enabled = False
 
         If mail_invite.Text = "" Then
@@ -28,7 +28,7 @@ Public Class Form7
         'envoi de l'invitation
         Dim httplink30 As String
         ' A new GUID is generated on every click, so each attempt carries a distinct token.
-        httplink30 = httplink10 & Me.mail_invite.Text & "&key=" & GLOBAL_LAB_DEVICE_ID & "&token=" & System.Guid.NewGuid.ToString
+        httplink30 = httplink10 & Uri.EscapeDataString(Me.mail_invite.Text) & "&key=" & GLOBAL_LAB_DEVICE_ID & "&token=" & System.Guid.NewGuid.ToString
 
         Try
             Dim req7 As HttpWebRequest = CType(WebRequest.Create(httplink30), HttpWebRequest)
@@ -39,12 +39,12 @@ Public Class Form7
             Do
                 response_str = sr.ReadLine
 
-                If response_str Is Nothing Then
+                If response_str Is Nothing OrElse response_str = "" Then
 
                 Else
 
-                    ' Any nonzero position from InStr counts as True. Every line is tested, so a
-                    ' later line overwrites an earlier message.
+                    ' Any nonzero position from InStr counts as True. Every non-empty line is tested,
+                    ' so a later line overwrites an earlier message.
                     If InStr(response_str, "OK") Then
                         Me.TXT_MESSAGE.Text = "Envoi transmis à nos serveurs pour  : " & Me.mail_invite.Text
                         Me.mail_invite.Text = ""
@@ -52,15 +52,16 @@ Public Class Form7
                         Me.TXT_MESSAGE.Refresh()
                     Else
 
+                        Button1.Enabled = False
                         If InStr(response_str, "Communication interdite") Then
                             Me.TXT_MESSAGE.Text = "Votre crédit est épuisé."
                         Else
                             Me.TXT_MESSAGE.Text = "Enregistrement impossible. Essayer plus tard ou contacter le support"
+                            Button1.Enabled = True
                         End If
 
 
                         Me.TXT_MESSAGE.Refresh()
-                        Button1.Enabled = False
                     End If
 
                 End If

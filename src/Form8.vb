@@ -2,6 +2,7 @@ Public Class Form8
 
     Private Sub PictureBox11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox11.Click
         Form1.MyTickerTimer.Enabled = True
+        If PictureBox7.Image IsNot Nothing Then PictureBox7.Image.Dispose()
         PictureBox7.Image = Nothing
         Me.Close()
 
@@ -49,7 +50,7 @@ Public Class Form8
                 ListBox1.Items.Add(Trim(accident(w, 1)) + "-" + Trim(accident(w, 2)))
             Next
             LAB_DATE.Text = "Accident déclaré"
-        Else
+        ElseIf GLOBAL_BOUCHON_NUMBER = 0 Then
             LAB_DATE.Text = "Pas de données Accident"
         End If
         Try
