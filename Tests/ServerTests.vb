@@ -368,6 +368,9 @@ Public Class ServerTests
         Assert.Equal(-90.0, cockpit.Angle_degre2(0, 0, 0, -1), 6)
         Assert.Equal(180.0, Math.Abs(cockpit.Angle_degre2(1, 0, 0, 0)), 6)
         Assert.Equal(90.0, cockpit.angle(3, 4, 5), 6)
+        ' One degree of longitude on the equator is one degree of arc.
+        Assert.Equal(Math.PI / 180, cockpit.distance_rad(0, 0, 0, 1), 9)
+        Assert.Equal(Math.PI / 180, cockpit.distance_radian(0, 0, 0, 1), 9)
     End Sub
 
     <Fact>

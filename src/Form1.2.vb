@@ -180,11 +180,11 @@ Partial Public Class Form1
         Dim Heading_deg_avant_P As String = ""
         Dim Heading_deg_futur As Double = 0.0
         Try
-            ' The decimal point is swapped for a comma so CDbl parses under a comma-decimal
-            ' culture. If either parse fails, heading stays 0 and the turn text stays empty, so no
-            ' turn arrow below is matched.
-            heading = Math.Round(CDbl(GLOBAL_LAB_angle.ToString.Replace(".", ",")))
-            prec_angle_av_P = Math.Round(CDbl(GLOBAL_PREC_MAJ_ANGLE.ToString.Replace(".", ",")))
+            ' A decimal comma is swapped for a point, read the same under any culture. If either
+            ' parse fails, heading stays 0 and the turn text stays empty, so no turn arrow below is
+            ' matched.
+            heading = Math.Round(Double.Parse(GLOBAL_LAB_angle.ToString.Replace(",", "."), Globalization.CultureInfo.InvariantCulture))
+            prec_angle_av_P = Math.Round(Double.Parse(GLOBAL_PREC_MAJ_ANGLE.ToString.Replace(",", "."), Globalization.CultureInfo.InvariantCulture))
             Heading_deg_avant_P = virage(prec_angle_av_P, heading)
             Heading_deg_futur = extrapolate_angle(prec_angle_av_P, heading)
         Catch expre As Exception
@@ -288,7 +288,7 @@ Partial Public Class Form1
 
     Public Function distance_rad(ByVal lat1 As Double, ByVal lon1 As Double, ByVal lat2 As Double, ByVal lon2 As Double) As Double
         Dim theta As Double = deg2rad(lon1) - deg2rad(lon2)
-        Dim dist As Double = Math.Sin(deg2rad(lat1)) * Math.Sin(deg2rad(lat2)) + Math.Cos(deg2rad(lat1)) * Math.Cos(deg2rad(lat2)) * Math.Cos(deg2rad(theta))
+        Dim dist As Double = Math.Sin(deg2rad(lat1)) * Math.Sin(deg2rad(lat2)) + Math.Cos(deg2rad(lat1)) * Math.Cos(deg2rad(lat2)) * Math.Cos(theta)
         dist = Math.Acos(dist)
         Return dist
     End Function
@@ -310,7 +310,7 @@ Partial Public Class Form1
         Dim d As Double
         'Criando uma distancia em radiano entre dois pontos, afim de deduzirmos um ângulo através da mesma
         Dim theta As Double = deg2rad(lon1) - deg2rad(lon2)
-        d = Math.Acos(Math.Sin(deg2rad(lat1)) * Math.Sin(deg2rad(lat2)) + Math.Cos(deg2rad(lat1)) * Math.Cos(deg2rad(lat2)) * Math.Cos(deg2rad(theta)))
+        d = Math.Acos(Math.Sin(deg2rad(lat1)) * Math.Sin(deg2rad(lat2)) + Math.Cos(deg2rad(lat1)) * Math.Cos(deg2rad(lat2)) * Math.Cos(theta))
         Return d
     End Function
 

@@ -454,10 +454,8 @@ Partial Public Class Form1
                 Panel2.Left = 1
                 Dim reversangle As Double
                 Try
-                    ' Converting text to Double follows the current culture. The dot is turned
-                    ' into a comma so a dot-decimal heading parses where the separator is a
-                    ' comma.
-                    reversangle = CStr(GLOBAL_LAB_angle.ToString.Replace(".", ","))
+                    ' A decimal comma is turned into a point, read the same under any culture.
+                    reversangle = Double.Parse(GLOBAL_LAB_angle.ToString.Replace(",", "."), Globalization.CultureInfo.InvariantCulture)
                     ' The heading is rounded to whole degrees before flipping.
                     reversangle = Math.Round(reversangle)
 

@@ -643,10 +643,13 @@ Partial Public Class Form1
             angle_extrapole = actual_angle + (difference / 2)
         End If
 
-        ' Results of 0 or below wrap up, so 0 becomes 360. Results above 360 are not wrapped: 340
-        ' to 355 gives 362.5.
+        ' Results of 0 or below wrap up, so 0 becomes 360. Results above 360 wrap down: 340 to 355
+        ' gives 2.5.
         If angle_extrapole <= 0 Then
             angle_extrapole = 360 + angle_extrapole
+        End If
+        If angle_extrapole > 360 Then
+            angle_extrapole = angle_extrapole - 360
         End If
 
 

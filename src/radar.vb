@@ -557,8 +557,9 @@ Public Class radar
         End If
 
         ' Handles the wrap at north. With a value of 30, a camera at 350 and a car at 10 both fall
-        ' within 30 of 0/360 and match, although their plain difference is 340.
-        If (ANGLE_RADAR.ToString.Replace(".", ",") >= (360 - GLOBAL_ANGLE_VALUE) Or (ANGLE_RADAR.ToString.Replace(".", ",") <= GLOBAL_ANGLE_VALUE)) AndAlso (ANGLE_VEHICULE.ToString.Replace(".", ",") >= (360 - GLOBAL_ANGLE_VALUE) Or (ANGLE_VEHICULE.ToString.Replace(".", ",") <= GLOBAL_ANGLE_VALUE)) Then
+        ' within 30 of 0/360 and match, although their plain difference is 340; a camera at 340
+        ' and a car at 25 are 45 apart across north and do not.
+        If (ANGLE_RADAR.ToString.Replace(".", ",") >= (360 - GLOBAL_ANGLE_VALUE) Or (ANGLE_RADAR.ToString.Replace(".", ",") <= GLOBAL_ANGLE_VALUE)) AndAlso (ANGLE_VEHICULE.ToString.Replace(".", ",") >= (360 - GLOBAL_ANGLE_VALUE) Or (ANGLE_VEHICULE.ToString.Replace(".", ",") <= GLOBAL_ANGLE_VALUE)) AndAlso Math.Abs(ANGLE_RADAR.ToString.Replace(".", ",") - ANGLE_VEHICULE.ToString.Replace(".", ",")) >= (360 - GLOBAL_ANGLE_VALUE) Then
             Return True
         End If
 
