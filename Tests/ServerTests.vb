@@ -360,6 +360,27 @@ Public Class ServerTests
     End Sub
 
     <Fact>
+    Public Sub AnAccidentAfterAMobileRadarShowsItsOwnStarsAndConfirmations()
+        Dim cockpit As Form1 = Global.PellaTia.My.MyProject.Forms.Form1
+        Dim rules As New radar
+        GLOBAL_LAB_latitude = "48,65"
+        GLOBAL_LAB_Longitude = "2,39"
+        GLOBAL_LAB_angle = ""
+        cockpit.ListBox3.Items.Add("48.651,2.391,,90,2,5,M,7,1")
+        rules.identifie_radar()
+        Assert.Equal("7", GLOBAL_REFERENCE_RADAR_PRESENT)
+        cockpit.ListBox3.Items.Clear()
+        cockpit.ListBox3.Items.Add("48.652,2.392,,0,101,2,A,4,0")
+        rules.identifie_radar()
+        Assert.Equal("A", GLOBAL_REFERENCE_RADAR_TYPE)
+        Assert.Equal("2", GLOBAL_REFERENCE_RADAR_MOBBYSTARS)
+        Assert.Equal("4", GLOBAL_REFERENCE_RADAR_PRESENT)
+        Assert.Equal("0", GLOBAL_REFERENCE_RADAR_ABSENT)
+        GLOBAL_LAB_latitude = "0"
+        GLOBAL_LAB_Longitude = "0"
+    End Sub
+
+    <Fact>
     Public Sub DistanceAndBearingBetweenTwoPoints()
         Dim cockpit As Form1 = Global.PellaTia.My.MyProject.Forms.Form1
         Assert.Equal(1.112, cockpit.distance(48.85, 2.35, 48.86, 2.35, "K"c), 3)

@@ -111,9 +111,10 @@ Public Class radar
                                 LOCAL_LONGITUDE = words(1).ToString
                                 LOCAL_RADAR_VOIE = words(7).ToString
 
-                                ' PRESENT and ABSENT are refreshed only for mobile cameras, so
-                                ' other types keep whatever these variables last held.
-                                If LOCAL_TYPE_RADAR = "M" Then
+                                ' PRESENT, ABSENT and the stars are refreshed for mobile cameras and
+                                ' accidents, the entries that show them; other types keep whatever
+                                ' these variables last held.
+                                If LOCAL_TYPE_RADAR = "M" Or LOCAL_TYPE_RADAR = "A" Then
                                     GLOBAL_REFERENCE_RADAR_MOBBYSTARS = LOCAL_TYPE_DIR
                                     LOCAL_REFERENCE_RADAR_PRESENT = words(7).ToString
                                     LOCAL_REFERENCE_RADAR_ABSENT = words(8).ToString
@@ -134,7 +135,8 @@ Public Class radar
                     End Try
                 Next j
 
-                If LOCAL_DISTANCE <> "" Then
+                ' A camera was kept when its position was copied.
+                If LOCAL_LATITUDE <> "" Then
                     GLOBAL_REFERENCE_RADAR_DISTANCE = LOCAL_DISTANCE
                     GLOBAL_REFERENCE_RADAR_VITESSE_MAX = LOCAL_TYPE_INDEX
                     GLOBAL_REFERENCE_RADAR_ANGLE = LOCAL_ANGLE
