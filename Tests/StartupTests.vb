@@ -45,6 +45,16 @@ Public Class StartupTests
     End Sub
 
     <Fact>
+    Public Sub OnBatteryTheTimeLeftComesFromTheLevelLeft()
+        Dim meter As Object = Activator.CreateInstance(GetType(BatteryStatus).GetNestedType("BatteryMeter", Reflection.BindingFlags.NonPublic))
+        meter.OnBattery(CByte(80), BatteryStatus.BatteryFlags.BATTERY_FLAG_HIGH)
+        meter.FirstCheck = Now.AddSeconds(-3600)
+        meter.OnBattery(CByte(70), BatteryStatus.BatteryFlags.BATTERY_FLAG_HIGH)
+        ' Ten points an hour: the seventy left last seven hours.
+        Assert.Equal("~7:00h", meter.GetStatusString())
+    End Sub
+
+    <Fact>
     Public Sub QuittingClosesTheTrackAndTheRadarListComesBackAtTheNextStart()
         WriteSettings("UserName", "jean", "key", "k-1")
         Dim radarLine As String = "48.8566,2.3522,90,50,7,3,F,A6"

@@ -148,11 +148,11 @@ Public Class BatteryStatus
                     If Me.CurrentPercentage < Me.FirstPercentage Then
                         ' time to compute time remaining !
                         If Me.TimeRun > 0 Then
-                            ' Linear estimate of a full 100% discharge minus the time already run.
-                            ' Example: 80% to 70% in 3600 s gives 100 / (10 / 3600) = 36000 s,
-                            ' minus 3600 leaves 32400 s, shown as "~9:00h". The guard above keeps
-                            ' the CByte difference positive.
-                            Me.TimeRemaining = CInt(100 / ((CDbl(CByte(Me.FirstPercentage - Me.CurrentPercentage)) / CDbl(Me.TimeRun))) - Me.TimeRun)
+                            ' Linear estimate of the time the current level lasts at the rate seen
+                            ' since the start. Example: 80% to 70% in 3600 s gives 70 / (10 / 3600)
+                            ' = 25200 s, shown as "~7:00h". The guard above keeps the CByte
+                            ' difference positive.
+                            Me.TimeRemaining = CInt(Me.CurrentPercentage / ((CDbl(CByte(Me.FirstPercentage - Me.CurrentPercentage)) / CDbl(Me.TimeRun))))
                         End If
                     End If
 
