@@ -58,18 +58,17 @@ Partial Public Class Form1
             ' with the text resting on the bottom edge.
             e.Graphics.DrawString(sLabel, _
                         pFont, _
-                        New SolidBrush(Color.Black), _
+                        Brushes.Black, _
                         4, _
                         PictureBox36.Height - pSize.Height)
 
             e.Graphics.DrawString(sLabel, _
                         pFont, _
-                        New SolidBrush(Color.White), _
+                        Brushes.White, _
                         2, _
                         PictureBox36.Height - pSize.Height - 2)
 
             pFont.Dispose()
-            e.Graphics.Dispose()
         Catch ex As Exception
         End Try
 
@@ -106,18 +105,17 @@ Partial Public Class Form1
             ' Same shadow layout as the sentinel caption.
             e.Graphics.DrawString(sLabel, _
                         pFont, _
-                        New SolidBrush(Color.Black), _
+                        Brushes.Black, _
                         4, _
                         PictureBox34.Height - pSize.Height)
 
             e.Graphics.DrawString(sLabel, _
                         pFont, _
-                        New SolidBrush(Color.White), _
+                        Brushes.White, _
                         2, _
                         PictureBox34.Height - pSize.Height - 2)
 
             pFont.Dispose()
-            e.Graphics.Dispose()
         Catch ex As Exception
         End Try
     End Sub
@@ -186,12 +184,11 @@ Partial Public Class Form1
             ' Centres the percentage at half the box size minus half the measured text size.
             e.Graphics.DrawString(sLabel, _
                         pFont, _
-                        New SolidBrush(Color.White), _
+                        Brushes.White, _
                         PictureBox43.Width / 2 - pSize.Width / 2, _
                         PictureBox43.Height / 2 - pSize.Height / 2)
 
             pFont.Dispose()
-            e.Graphics.Dispose()
         Catch ex As Exception
         End Try
 
