@@ -47,10 +47,13 @@ Public Class OSMTileDownloader
     
     Public Sub Download(ByVal newQueueEntry As TileQueueEntry)
 
-        If queue.Contains(newQueueEntry) = False Then
-            queue.Enqueue(newQueueEntry)
-            StartDownload()
-        End If
+        ' The queue is shared with the downloader thread, so each use of it holds its lock.
+        SyncLock queue
+            If queue.Contains(newQueueEntry) = False Then
+                queue.Enqueue(newQueueEntry)
+                StartDownload()
+            End If
+        End SyncLock
 
     End Sub
 
@@ -81,7 +84,11 @@ Public Class OSMTileDownloader
                 ' and the queue is checked again.
                 UnmanagedMutex.ResetEvent(newDownloadHandle)
 
-                currentEntry = queue.Dequeue
+                SyncLock queue
+                    ' The queue may have been cleared since it was counted.
+                    If queue.Count = 0 Then Exit While
+                    currentEntry = queue.Dequeue
+                End SyncLock
                 ' A file already on disk is skipped and raises no DownloadedTile event.
                 If IO.File.Exists(currentEntry.fileName) = False Then
                     ' The file is not downloaded yet.
@@ -149,7 +156,12 @@ Public Class OSMTileDownloader
                 End If
             End If
         Catch ex As Exception
-            ' Cannot download the tile.  The user gets a fake tile.
+            ' Cannot download the tile.  The user gets a fake tile, and a part written is removed
+            ' so that the next request downloads it again.
+            If Not fileWriter Is Nothing Then
+                fileWriter.Close()
+                IO.File.Delete(fileName)
+            End If
         End Try
 
         ' Streams are closed on both the success and the failure path.
@@ -176,7 +188,9 @@ Public Class OSMTileDownloader
     End Sub
 
     Public Sub StopDownloader()
-        queue.Clear()
+        SyncLock queue
+            queue.Clear()
+        End SyncLock
         ' stopHandle is zero when no thread was started or after it exited.
         If stopHandle <> System.IntPtr.Zero Then
             UnmanagedMutex.SetEvent(stopHandle)
@@ -184,6 +198,8 @@ Public Class OSMTileDownloader
     End Sub
 
     Public Sub ClearQueue()
-        queue.Clear()
+        SyncLock queue
+            queue.Clear()
+        End SyncLock
     End Sub
 End Class
