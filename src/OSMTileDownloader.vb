@@ -156,17 +156,14 @@ Public Class OSMTileDownloader
                 End If
             End If
         Catch ex As Exception
-            ' Cannot download the tile.  The user gets a fake tile, and a part written is removed
-            ' so that the next request downloads it again.
-            If Not fileWriter Is Nothing Then
-                fileWriter.Close()
-                IO.File.Delete(fileName)
-            End If
+            ' Cannot download the tile.  The user gets a fake tile.
         End Try
 
         ' Streams are closed on both the success and the failure path.
         If Not receiveReader Is Nothing Then receiveReader.Close()
         If Not fileWriter Is Nothing Then fileWriter.Close()
+        ' A part written before a failure is removed, so that the next request downloads it again.
+        If Not fileWriter Is Nothing AndAlso Not result Then IO.File.Delete(fileName)
         If Not r Is Nothing Then r.Close()
 
         Return (result)
