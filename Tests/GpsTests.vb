@@ -11,6 +11,9 @@ Public Class GpsTests
         FreshStart()
     End Sub
 
+    ''' <summary>The fix that the receiver lines send.</summary>
+    Private Const Fix As String = "GPRMC,120000.00,A,4807.0380,N,01131.0000,E,10.4,89.6,161226,,"
+
     Private Shared Function Receiver(ByVal cockpit As Form1) As ClassGPS
         Return CType(GetType(Form1).GetField("_pGPS", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(cockpit), ClassGPS)
     End Function
@@ -38,7 +41,7 @@ Public Class GpsTests
     Public Sub Form5FindsTheReceiverAndButton2KeepsItsPort()
         WriteSettings("UserName", "jean", "Portname", "COM1:")
         ' A receiver that speaks once a second and is quiet in between.
-        Using line As New ReceiverLine(), feed As New Threading.Timer(Sub() line.Send(ReceiverLine.Sentence("GPRMC,120000.00,A,4807.0380,N,01131.0000,E,10.4,89.6,161226,,")), Nothing, 500, 1000)
+        Using line As New ReceiverLine(), feed As New Threading.Timer(Sub() line.Send(ReceiverLine.Sentence(Fix)), Nothing, 500, 1000)
             Dim detection As Form5 = Global.PellaTia.My.MyProject.Forms.Form5
             detection.Show()
             Click(detection.Button1)
@@ -137,7 +140,7 @@ Public Class GpsTests
             Dim fixes As New List(Of ClassGPS.InfoRMC)
             AddHandler gps.NewInfoRMC, Sub(info) fixes.Add(info)
             gps.Start()
-            Dim sentence As String = ReceiverLine.Sentence("GPRMC,120000.00,A,4807.0380,N,01131.0000,E,10.4,89.6,161226,,")
+            Dim sentence As String = ReceiverLine.Sentence(Fix)
             For Each part As String In {sentence.Substring(0, 30), sentence.Substring(30)}
                 line.Send(part)
                 Threading.Thread.Sleep(300)
