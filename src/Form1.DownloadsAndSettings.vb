@@ -432,7 +432,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Timer4_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cherche_radar.Tick
+    Private Sub cherche_radar_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cherche_radar.Tick
         radar.identifie_radar()
     End Sub
 

@@ -674,7 +674,7 @@ Partial Public Class Form1
 
     End Function
 
-    Private Sub PictureBox39_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Compteur_Centaine.Click
+    Private Sub Compteur_Centaine_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Compteur_Centaine.Click
 
 
     End Sub

@@ -8,7 +8,7 @@ Partial Public Class Form1
 #End Region
 
 
-    Private Sub Maj_vitesse(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer2.Tick
+    Private Sub Maj_affichage(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer2.Tick
 
         Dim niveau_batterie As Integer
         niveau_batterie = pBatteryStatus.GetBatteryLifePercent()
