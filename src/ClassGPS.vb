@@ -18,7 +18,7 @@ Public Class ClassGPS
         End Sub
 
         Public Sub New(ByVal wTrame As String)
-            Dim wHour, wMin, wSec As Integer
+            Dim wDeg, wMin, wSec As Integer
             Dim wTrap As Integer
             Dim wEr As Exception
             Dim wTabTrame() As String
@@ -88,10 +88,10 @@ Public Class ClassGPS
             ' gives the same.
             If wTabTrame(3) Like "####.######" OrElse wTabTrame(3) Like "####.#####" OrElse wTabTrame(3) Like "####.####" OrElse wTabTrame(3) Like "####.###" Then
                 If wTabTrame(4) = "N" OrElse wTabTrame(4) = "S" Then
-                    wHour = Int32.Parse(wTabTrame(3).Substring(0, 2))
+                    wDeg = Int32.Parse(wTabTrame(3).Substring(0, 2))
                     wMin = Int32.Parse(wTabTrame(3).Substring(2, 2))
                     wSec = CInt((Int32.Parse(wTabTrame(3).PadRight(9, "0"c).Substring(5, 4)) * 6) / 1000)
-                    Latitude = ToUnit(wHour, wMin, wSec)
+                    Latitude = ToUnit(wDeg, wMin, wSec)
                     ' South is stored as a negative latitude.
                     If wTabTrame(4) = "S" Then Latitude = -Latitude
                 End If
@@ -100,10 +100,10 @@ Public Class ClassGPS
             ' 31/60, about 11.5167.
             If wTabTrame(5) Like "#####.######" OrElse wTabTrame(5) Like "#####.#####" OrElse wTabTrame(5) Like "#####.####" OrElse wTabTrame(5) Like "#####.###" Then
                 If wTabTrame(6) = "E" OrElse wTabTrame(6) = "W" Then
-                    wHour = Int32.Parse(wTabTrame(5).Substring(0, 3))
+                    wDeg = Int32.Parse(wTabTrame(5).Substring(0, 3))
                     wMin = Int32.Parse(wTabTrame(5).Substring(3, 2))
                     wSec = CInt((Int32.Parse(wTabTrame(5).PadRight(10, "0"c).Substring(6, 4)) * 6) / 1000)
-                    Longitude = ToUnit(wHour, wMin, wSec)
+                    Longitude = ToUnit(wDeg, wMin, wSec)
                     ' West is stored as a negative longitude.
                     If wTabTrame(6) = "W" Then Longitude = -Longitude
                 End If
@@ -168,7 +168,7 @@ Public Class ClassGPS
 
     End Class
 
-    Private WithEvents newsock As OpenNETCF.IO.Serial.Port
+    Private WithEvents pPort As OpenNETCF.IO.Serial.Port
     Private MyAppSettings As MyAppSettings
     Public Event NewTrame(ByVal wTrame As String)
     Public Event NewInfoRMC(ByVal wInfo As ClassGPS.InfoRMC)
@@ -197,7 +197,7 @@ Public Class ClassGPS
 
     Public ReadOnly Property IsRunning() As Boolean
         Get
-            Return newsock.IsOpen
+            Return pPort.IsOpen
         End Get
 
     End Property
@@ -267,7 +267,7 @@ Public Class ClassGPS
         settings.BasicSettings.StopBits = OpenNETCF.IO.Serial.StopBits.one
         settings.BasicSettings.ByteSize = 8
         settings.DSRSensitive = False
-        newsock = New OpenNETCF.IO.Serial.Port(GLOBAL_PORT_NAME, settings)
+        pPort = New OpenNETCF.IO.Serial.Port(GLOBAL_PORT_NAME, settings)
 
         pTimer = New System.Windows.Forms.Timer()
         pTimer.Enabled = False
@@ -284,9 +284,9 @@ Public Class ClassGPS
 
         ' The timer starts only after a successful open, so calling Start on an open port changes
         ' nothing.
-        If newsock.IsOpen = False Then
+        If pPort.IsOpen = False Then
             Try
-                newsock.Open()
+                pPort.Open()
             Catch ex As Exception
                 RaiseEvent ExeptionOccurs(ex)
                 MessageBox.Show("Le GPS n'est pas detecté")
@@ -307,8 +307,8 @@ Public Class ClassGPS
         ' closed.
         pTimer.Enabled = False
 
-        If newsock.IsOpen Then
-            newsock.Close()
+        If pPort.IsOpen Then
+            pPort.Close()
         End If
 
     End Sub
@@ -373,7 +373,7 @@ Public Class ClassGPS
 
     Private Sub pTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles pTimer.Tick
 
-        If newsock.IsOpen = False Then Exit Sub
+        If pPort.IsOpen = False Then Exit Sub
 
         ' No valid sentence for Timeout milliseconds while the port is open.
         If Environment.TickCount - pLastReception > pTimeout Then
@@ -383,7 +383,7 @@ Public Class ClassGPS
 
         Dim b(512) As Byte
 
-        b = newsock.Input
+        b = pPort.Input
 
         ' Received bytes are decoded as ASCII.
         Dim wByteArrayString As String = System.Text.Encoding.ASCII.GetString(b, 0, b.Length)

@@ -25,13 +25,13 @@ Public Class Crypto
         Dim strResult As String
         Dim hashMD5 As New MD5CryptoServiceProvider
         sKey = ScrambleKey(sKey)
-        Dim d As New TripleDESCryptoServiceProvider
-        d.Mode = CipherMode.ECB
-        d.Padding = PaddingMode.Zeros
+        Dim DES As New TripleDESCryptoServiceProvider
+        DES.Mode = CipherMode.ECB
+        DES.Padding = PaddingMode.Zeros
 
-        d.Key = hashMD5.ComputeHash(Encoding.ASCII.GetBytes(sKey))
+        DES.Key = hashMD5.ComputeHash(Encoding.ASCII.GetBytes(sKey))
         bytesBuff = Convert.FromBase64String(sOut)
-        Dim bytes As Byte() = d.CreateDecryptor.TransformFinalBlock(bytesBuff, 0, bytesBuff.Length)
+        Dim bytes As Byte() = DES.CreateDecryptor.TransformFinalBlock(bytesBuff, 0, bytesBuff.Length)
 
         strResult = Text.Encoding.ASCII.GetString(bytes, 0, bytes.Length)
         Return System.Text.RegularExpressions.Regex.Replace(strResult, "[^\x20-\x7E\s]", "")

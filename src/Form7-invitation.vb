@@ -26,12 +26,12 @@ Public Class Form7
 
 
         'envoi de l'invitation
-        Dim httplink30 As String
+        Dim url As String
         ' A new GUID is generated on every click, so each attempt carries a distinct token.
-        httplink30 = httplink10 & Uri.EscapeDataString(Me.mail_invite.Text) & "&key=" & GLOBAL_LAB_DEVICE_ID & "&token=" & System.Guid.NewGuid.ToString
+        url = httplink10 & Uri.EscapeDataString(Me.mail_invite.Text) & "&key=" & GLOBAL_LAB_DEVICE_ID & "&token=" & System.Guid.NewGuid.ToString
 
         Try
-            Dim req7 As HttpWebRequest = CType(WebRequest.Create(httplink30), HttpWebRequest)
+            Dim req7 As HttpWebRequest = CType(WebRequest.Create(url), HttpWebRequest)
 
             req7.UserAgent = "Pellatia"
             Dim resp7 As HttpWebResponse = CType(req7.GetResponse, HttpWebResponse)

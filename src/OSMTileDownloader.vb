@@ -24,7 +24,7 @@ Public Class OSMTileDownloader
         End Sub
       
         Public Overrides Function Equals(ByVal otherObject As Object) As Boolean
-            Dim your As TileQueueEntry
+            Dim otherEntry As TileQueueEntry
 
             ' The type must match exactly, so a subclass instance never equals a TileQueueEntry.
             If otherObject.GetType.Equals(GetType(TileQueueEntry)) <> True Then
@@ -32,10 +32,10 @@ Public Class OSMTileDownloader
                 ' to this TileQueueEntry.
                 Return False
             End If
-            your = CType(otherObject, TileQueueEntry)
+            otherEntry = CType(otherObject, TileQueueEntry)
             ' Only fileName decides equality, so a second request for the same file with a
             ' different url is treated as a duplicate.
-            If your.fileName = fileName Then
+            If otherEntry.fileName = fileName Then
                 Return True
             Else
                 Return False
@@ -127,7 +127,7 @@ Public Class OSMTileDownloader
         Dim result As Boolean
         Dim receiveReader As IO.Stream = Nothing
         Dim fileWriter As IO.FileStream = Nothing
-        Dim r As System.Net.WebResponse = Nothing
+        Dim response As System.Net.WebResponse = Nothing
         Dim counter As Integer = 32768 ' 32 kB
         Dim bytesReceivedBuffer(counter - 1) As Byte
         Dim request As System.Net.WebRequest
@@ -136,9 +136,9 @@ Public Class OSMTileDownloader
             request = System.Net.WebRequest.Create(url)
 
             If Not request Is Nothing Then
-                r = request.GetResponse
-                If Not r Is Nothing Then
-                    receiveReader = r.GetResponseStream
+                response = request.GetResponse
+                If Not response Is Nothing Then
+                    receiveReader = response.GetResponseStream
                     If Not receiveReader Is Nothing Then
                         fileWriter = New IO.FileStream(fileName, IO.FileMode.Create)
                         If Not fileWriter Is Nothing Then
@@ -164,7 +164,7 @@ Public Class OSMTileDownloader
         If Not fileWriter Is Nothing Then fileWriter.Close()
         ' A part written before a failure is removed, so that the next request downloads it again.
         If Not fileWriter Is Nothing AndAlso Not result Then IO.File.Delete(fileName)
-        If Not r Is Nothing Then r.Close()
+        If Not response Is Nothing Then response.Close()
 
         Return (result)
     End Function

@@ -50,7 +50,7 @@ Public Class radar
                 Dim j As Integer
                 For j = 0 To Form1.ListBox3.Items.Count - 1
 
-                    Dim ANGLE_DEBUT, ANGLE_FIN, angle_approche_OLD, MYLINE1 As Double
+                    Dim ANGLE_DEBUT, ANGLE_FIN, angle_approche_OLD, MYLINE_DISTANCE As Double
 
                     MYLINE = Form1.ListBox3.Items(j)
                     Dim ch As String = MYLINE
@@ -69,10 +69,10 @@ Public Class radar
                         ' text, so parsing them assumes a culture whose decimal separator is a
                         ' comma. Comparing such a string with a number converts it back to Double
                         ' through VB's implicit conversion under the current culture.
-                        MYLINE1 = Form1.distance(GLOBAL_LAB_latitude.ToString.Replace(".", ","), GLOBAL_LAB_Longitude.ToString.Replace(".", ","), words(0).ToString.Replace(".", ","), words(1).ToString.Replace(".", ","), "K")
+                        MYLINE_DISTANCE = Form1.distance(GLOBAL_LAB_latitude.ToString.Replace(".", ","), GLOBAL_LAB_Longitude.ToString.Replace(".", ","), words(0).ToString.Replace(".", ","), words(1).ToString.Replace(".", ","), "K")
                         ' Because this test is <=, a later line at exactly the same distance
                         ' replaces an earlier one.
-                        If MYLINE1 <= LOCAL_DISTANCE.ToString.Replace(".", ",") Then
+                        If MYLINE_DISTANCE <= LOCAL_DISTANCE.ToString.Replace(".", ",") Then
                             If words(2).ToString = "" Then
                                 FLAG_ANGLE = True
                             End If
@@ -102,7 +102,7 @@ Public Class radar
                                     Form1.Label43.ForeColor = Color.Red
                                 End Try
 
-                                LOCAL_DISTANCE = MYLINE1.ToString
+                                LOCAL_DISTANCE = MYLINE_DISTANCE.ToString
                                 LOCAL_TYPE_INDEX = words(3).ToString
                                 LOCAL_ANGLE = words(2).ToString
                                 LOCAL_TYPE_RADAR = words(6).ToString
@@ -166,7 +166,7 @@ Public Class radar
     ''' </summary>
     Public Sub traite_radar()
 
-        Dim ____angle As Double
+        Dim angle_approche As Double
         If (GLOBAL_LAB_latitude <> 0) And (GLOBAL_LAB_Longitude <> 0) AndAlso (GLOBAL_REFERENCE_RADAR_DISTANCE <> "") Then
 
             Dim veh_rad, REF_veh_rad, LAST_veh_rad, app_rad, app_veh, app_ref As Double
@@ -193,9 +193,9 @@ Public Class radar
                 app_veh = veh_rad
                 app_ref = REF_veh_rad
                 ' The three arguments are the sides of the triangle formed by the previous fix,
-                ' the current fix and the camera. If this throws, ____angle stays 0, which fails
-                ' every 90..180 test below, so nothing is shown on this pass.
-                ____angle = Form1.angle(app_rad, app_veh, app_ref)
+                ' the current fix and the camera. If this throws, angle_approche stays 0, which
+                ' fails every 90..180 test below, so nothing is shown on this pass.
+                angle_approche = Form1.angle(app_rad, app_veh, app_ref)
             Catch zero_ex As Exception
             End Try
 
@@ -203,8 +203,8 @@ Public Class radar
             Form1.LAB_RADAR_ANGLE.Text = GLOBAL_REFERENCE_RADAR_ANGLE
             Form1.LAB_RADAR_VITESSE_MAX.Text = GLOBAL_REFERENCE_RADAR_VITESSE_MAX
 
-            If IsNumeric(____angle) = False Then
-                ____angle = 180
+            If IsNumeric(angle_approche) = False Then
+                angle_approche = 180
             End If
 
             ' The car is approaching, or has not moved relative to the camera.
@@ -212,7 +212,7 @@ Public Class radar
                 ' Early preview band, from just over 1 km up to 2 km. It shows the type and the
                 ' distance in km, rounded to 2 decimals.
                 If ((LAST_veh_rad.ToString.Replace(".", ",") > 1) And (LAST_veh_rad.ToString.Replace(".", ",") <= 2)) Then
-                    If ____angle <= 180 And ____angle >= 90 Then
+                    If angle_approche <= 180 And angle_approche >= 90 Then
 
                         If GLOBAL_REFERENCE_RADAR_TYPE = "F" Then
 
@@ -270,7 +270,7 @@ Public Class radar
                 End If
                 ' GLOBAL_DISTANCE is in metres; dividing by 1000 compares it in km with veh_rad.
                 If LAST_veh_rad.ToString.Replace(".", ",") < (GLOBAL_DISTANCE / 1000) Then
-                    If ____angle <= 180 And ____angle >= 90 Then
+                    If angle_approche <= 180 And angle_approche >= 90 Then
                         If CHECK_ANGLE(GLOBAL_REFERENCE_RADAR_ANGLE.ToString, GLOBAL_LAB_angle.ToString) = True Then
 
                             If GLOBAL_REFERENCE_RADAR_VITESSE_MAX <> "" Then
