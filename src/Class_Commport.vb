@@ -55,9 +55,8 @@ Public Class Class_Commport
                 End If
                 myPort.Close()
             Catch e As Exception
-                Dim chain As String = e.Message
             End Try
-            Math.Max(Interlocked.Increment(count), count - 1)
+            count += 1
         Next
         If result <> "" Then
             If InStr(result, "$") Then

@@ -46,7 +46,6 @@ Public Class Crypto
             intKeyPos = v_strKey.Length - intCtr + 1
             strTemp.Append(Mid(v_strKey, intKeyPos, 1))
         Next
-        Dim str As String = strTemp.ToString()
         Return strTemp.ToString
     End Function
 End Class

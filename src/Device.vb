@@ -152,7 +152,7 @@ Public Class BatteryStatus
                             ' since the start. Example: 80% to 70% in 3600 s gives 70 / (10 / 3600)
                             ' = 25200 s, shown as "~7:00h". The guard above keeps the CByte
                             ' difference positive.
-                            Me.TimeRemaining = CInt(Me.CurrentPercentage / ((CDbl(CByte(Me.FirstPercentage - Me.CurrentPercentage)) / CDbl(Me.TimeRun))))
+                            Me.TimeRemaining = CInt(Me.CurrentPercentage / (CByte(Me.FirstPercentage - Me.CurrentPercentage) / Me.TimeRun))
                         End If
                     End If
 
@@ -176,7 +176,7 @@ Public Class BatteryStatus
             Else
                 ' idem...
                 If Me.TimeRemaining > 0 Then
-                    Dim ts As TimeSpan = TimeSpan.FromSeconds(CDbl(Me.TimeRemaining))
+                    Dim ts As TimeSpan = TimeSpan.FromSeconds(Me.TimeRemaining)
                     ' Hours leaves out whole days, so estimates of 24 h or more show only the
                     ' remainder.
                     retval = "~" + ts.Hours.ToString("0") + ":" + ts.Minutes.ToString("00") + "h"
@@ -264,7 +264,7 @@ Public Class BatteryStatus
         Me.lastChecked = Now()
         ' Only a return of 1 counts as success. False asks for cached values rather than a fresh
         ' driver query.
-        If Convert.ToInt32(GetSystemPowerStatusEx(Me.Status, False)) = 1 Then
+        If GetSystemPowerStatusEx(Me.Status, False) = 1 Then
             Me.statusValid = True
             ' Only bit 1 is tested, so AC_LINE_UNKNOWN (&HFF) counts as online and
             ' AC_LINE_BACKUP_POWER (&H2) counts as battery.

@@ -110,12 +110,10 @@ Partial Public Class Form1
                 Dim pays As String = ""
 
                 Try
-                    Dim strmyrequete As String
                     Dim myrequete As String
                     ' ToString follows the current culture, so a comma decimal separator is
                     ' turned into a dot for the URL. For example, 48,85 becomes 48.85.
-                    strmyrequete = httplink20 & GLOBAL_LAB_latitude.ToString.Replace(",", ".") & "&lon=" & GLOBAL_LAB_Longitude.ToString.Replace(",", ".") & "&zoom=18&addressdetails=0&format=xml"
-                    myrequete = CStr(strmyrequete)
+                    myrequete = httplink20 & GLOBAL_LAB_latitude.ToString.Replace(",", ".") & "&lon=" & GLOBAL_LAB_Longitude.ToString.Replace(",", ".") & "&zoom=18&addressdetails=0&format=xml"
                     wrGETURL = WebRequest.Create(myrequete)
                     wrGETURL.Timeout = 10000
                     objStream = wrGETURL.GetResponse
@@ -163,11 +161,9 @@ Partial Public Class Form1
                 End Try
 
                 Try
-                    Dim strmyrequete As String
                     Dim myrequete As String
 
-                    strmyrequete = httplink14 & GLOBAL_LAB_latitude.ToString.Replace(",", ".") & "," & GLOBAL_LAB_Longitude.ToString.Replace(",", ".") & "&sensor=false&oe=utf8&output=csv"
-                    myrequete = CStr(strmyrequete)
+                    myrequete = httplink14 & GLOBAL_LAB_latitude.ToString.Replace(",", ".") & "," & GLOBAL_LAB_Longitude.ToString.Replace(",", ".") & "&sensor=false&oe=utf8&output=csv"
                     wrGETURL = WebRequest.Create(myrequete)
                     wrGETURL.Timeout = 10000
                     objStream = wrGETURL.GetResponse
@@ -189,24 +185,24 @@ Partial Public Class Form1
                         ' Only names starting with A, E, D or N are kept. Text after the first
                         ' space is used: "N 7" gives "7", "D 906" gives "906", "A7" stays
                         ' "A7", and "Avenue Foch" gives "Foch", which is rejected.
-                        If Mid(CStr(voie), 1, 1) = "A" Or Mid(CStr(voie), 1, 1) = "E" Or Mid(CStr(voie), 1, 1) = "D" Or Mid(CStr(voie), 1, 1) = "N" Then
+                        If Mid(voie, 1, 1) = "A" Or Mid(voie, 1, 1) = "E" Or Mid(voie, 1, 1) = "D" Or Mid(voie, 1, 1) = "N" Then
 
-                            Dim indexdech As Integer = InStr(CStr(voie), " ")
+                            Dim indexdech As Integer = InStr(voie, " ")
 
                             Dim estNumerique As Boolean = False
                             If indexdech > 0 Then
-                                voie = Mid(CStr(voie), indexdech, 100).Trim.ToString
+                                voie = Mid(voie, indexdech, 100).Trim
                             End If
                             ' One digit anywhere is enough to count as numeric.
                             For compteur = 1 To Len(voie)
-                                If IsNumeric(Mid(CStr(voie), compteur, 1)) Then
+                                If IsNumeric(Mid(voie, compteur, 1)) Then
                                     estNumerique = True
                                 End If
                             Next compteur
 
                             ' The result needs fewer than 6 characters and at least one digit.
                             If Len(voie) < 6 And estNumerique = True Then
-                                GLOBAL_VOIE = CStr(voie)
+                                GLOBAL_VOIE = voie
                             Else
                                 GLOBAL_VOIE = ""
                             End If
@@ -252,18 +248,16 @@ Partial Public Class Form1
                 ' False.
                 monarraystring = GLOBAL_SLUG_UPD_POS.Split(",")
                 Try
-                    Dim strmyrequete As String
                     Dim myrequete As String
 
                     ' The road is sent as country and road number, for example "FR-7", or
                     ' "FR-" when no road was found.
-                    strmyrequete = httplink2 & monarraystring(0) & "&key=" & GLOBAL_LAB_DEVICE_ID & "&lat=" & monarraystring(1) & "&lon=" & monarraystring(2) & "&speed=" & monarraystring(3) & "&angle=" & monarraystring(4) & "&time=" & monarraystring(5) & "&road=" & GLOBAL_COUNTRY & "-" & GLOBAL_VOIE
-                    myrequete = CStr(strmyrequete)
+                    myrequete = httplink2 & monarraystring(0) & "&key=" & GLOBAL_LAB_DEVICE_ID & "&lat=" & monarraystring(1) & "&lon=" & monarraystring(2) & "&speed=" & monarraystring(3) & "&angle=" & monarraystring(4) & "&time=" & monarraystring(5) & "&road=" & GLOBAL_COUNTRY & "-" & GLOBAL_VOIE
                     wrGETURL = WebRequest.Create(myrequete)
                     wrGETURL.UserAgent = "Pellatia"
                     wrGETURL.Credentials = CredentialCache.DefaultCredentials
                     wrGETURL.Timeout = 25000
-                    objStream = CType(wrGETURL.GetResponse, Net.HttpWebResponse)
+                    objStream = wrGETURL.GetResponse
                     Dim responseStream As System.IO.Stream = objStream.GetResponseStream
                     monFichier = New StreamReader(responseStream)
                     Dim myreponse1 As String = monFichier.ReadToEnd()

@@ -534,20 +534,12 @@ Partial Public Class Form1
 
         Try
 
-            Dim server_url_chartered As String
-            Dim server_url_norm As String
-
-
-            server_url_chartered = httplink5
-
-            server_url_norm = httplink5
-
             Dim request As HttpWebRequest
             Dim Response As HttpWebResponse
             Dim ReadStream As Stream
 
 
-            request = WebRequest.Create(server_url_chartered.ToString)
+            request = WebRequest.Create(httplink5)
             request.UserAgent = "Pellatia"
             request.Timeout = 15000
             Response = request.GetResponse()
@@ -686,7 +678,7 @@ Partial Public Class Form1
             Try
                 SafePlay(path + "\annulation.wav", 0)
             Catch ex As Exception
-                GLOBAL_FILE_MSG.Items.Add(ex.Message.ToString)
+                GLOBAL_FILE_MSG.Items.Add(ex.Message)
             End Try
         Else
             GLOBAL_FILE_ATTENTE.Items.Add(GLOBAL_TYPE_UPD & "," & GLOBAL_MANUAL_ELEM_FILE_ATTENTE)

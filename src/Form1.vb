@@ -250,7 +250,7 @@ Partial Public Class Form1
 
         Try
             ' Non-numeric speed text throws, and the catch shows "999" in the "R" colour.
-            GLOBAL_MAP_VITESSE = CType(Math.Round(CDbl(LAB_Vitesse.Text)), String)
+            GLOBAL_MAP_VITESSE = Math.Round(CDbl(LAB_Vitesse.Text))
             test = GLOBAL_MAP_VITESSE
             ' A rounded speed of 5 or less shows as 0 / "000".
             If test > 5 Then

@@ -67,7 +67,6 @@ Public Class XMLConfig
     End Sub
 
     Public Sub SetSetting(ByVal parametername As String, ByVal value As System.Drawing.Color)
-        Dim [cStr] As String
         Dim c As Integer
 
         ' Packs RGB into one number and drops alpha, so R=255, G=128, B=0 gives 16744448, written
@@ -75,8 +74,7 @@ Public Class XMLConfig
         c = value.R
         c = 256 * c + value.G
         c = 256 * c + value.B
-        [cStr] = c.ToString("X6")
-        SetSetting(parametername, [cStr])
+        SetSetting(parametername, c.ToString("X6"))
     End Sub
 
     Public Function GetSetting(ByVal parametername As String, Optional ByVal defaultValue As String = "") As String

@@ -53,12 +53,11 @@ Public Class radar
                     Dim ANGLE_DEBUT, ANGLE_FIN, angle_approche_OLD, MYLINE_DISTANCE As Double
 
                     MYLINE = Form1.ListBox3.Items(j)
-                    Dim ch As String = MYLINE
                     ' Field layout as read here: 0 latitude, 1 longitude, 2 camera heading, 3
                     ' speed limit, 5 the value stored in MOBBYSTARS, 6 type (F, M or A), 7 lane
                     ' text, or the PRESENT text for "M" lines, and 8 the ABSENT text for "M"
                     ' lines.
-                    Dim words As String() = ch.Split(New Char() {","})
+                    Dim words As String() = MYLINE.Split(New Char() {","})
 
                     Dim FLAG_ANGLE As Boolean
                     FLAG_ANGLE = False
