@@ -143,7 +143,7 @@ Public Class ClassGPS
             If wTabTrame(0) <> "GPGSV" Then Throw New ArgumentException()
 
             'We can have only one time Satellites in view in a GSV line ... allways
-            SatellitesInView = wTabTrame(3).ToString
+            SatellitesInView = wTabTrame(3)
             'We can have one to four time Elevation, Azimuth, Signal To Noise Ratio
             'By Satellites that it is seeing
             For wIndex = 1 To 4

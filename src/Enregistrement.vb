@@ -55,7 +55,7 @@ Public Class Enregistrement
 
         GUID = System.Guid.NewGuid
         valeur = GUID.ToString
-        TXT_KEY.Text = valeur.ToString
+        TXT_KEY.Text = valeur
 
         If TXT_USERNAME.Text = "" Then
             TXT_MESSAGE.Text = "Username ne peut être vide"
@@ -86,7 +86,7 @@ Public Class Enregistrement
         TXT_MESSAGE.Refresh()
 
         Dim url As String
-        url = (httplink8 & Uri.EscapeDataString(TXT_USERNAME.Text) & "&password=" & Uri.EscapeDataString(TXT_PASSWORD.Text) & "&email=" & Uri.EscapeDataString(TXT_Email.Text) & "&key=" & valeur.ToString & "&country=" & Uri.EscapeDataString(COMBO_PAYS.SelectedItem.ToString))
+        url = (httplink8 & Uri.EscapeDataString(TXT_USERNAME.Text) & "&password=" & Uri.EscapeDataString(TXT_PASSWORD.Text) & "&email=" & Uri.EscapeDataString(TXT_Email.Text) & "&key=" & valeur & "&country=" & Uri.EscapeDataString(COMBO_PAYS.SelectedItem.ToString))
 
         'directly connects to url and throws an error if connection is not established
         Dim sr As StreamReader
@@ -112,7 +112,7 @@ Public Class Enregistrement
                 Else
                     If strLine = "OK" Then
                         SaveSettings()
-                        GLOBAL_LAB_DEVICE_ID = valeur.ToString
+                        GLOBAL_LAB_DEVICE_ID = valeur
                         TXT_MESSAGE.Text = "Enregistrement réussi.Passer maintenant a la section Paramètres , regler le port COM GPS, valider et relancer Pellatia."
                         TXT_MESSAGE.Refresh()
 

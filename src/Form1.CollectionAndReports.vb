@@ -50,7 +50,7 @@ Partial Public Class Form1
                 objStream.Close()
                 If Not myreponse12 Is Nothing Then
                     Try
-                        GLOBAL_MOBBYSTARS = myreponse12.ToString
+                        GLOBAL_MOBBYSTARS = myreponse12
                     Catch
                         GLOBAL_MOBBYSTARS = "0"
                     End Try
@@ -111,9 +111,9 @@ Partial Public Class Form1
 
                 Try
                     Dim myrequete As String
-                    ' ToString follows the current culture, so a comma decimal separator is
-                    ' turned into a dot for the URL. For example, 48,85 becomes 48.85.
-                    myrequete = httplink20 & GLOBAL_LAB_latitude.ToString.Replace(",", ".") & "&lon=" & GLOBAL_LAB_Longitude.ToString.Replace(",", ".") & "&zoom=18&addressdetails=0&format=xml"
+                    ' The coordinates are text in the current culture, so a comma decimal
+                    ' separator is turned into a dot for the URL. For example, 48,85 becomes 48.85.
+                    myrequete = httplink20 & GLOBAL_LAB_latitude.Replace(",", ".") & "&lon=" & GLOBAL_LAB_Longitude.Replace(",", ".") & "&zoom=18&addressdetails=0&format=xml"
                     wrGETURL = WebRequest.Create(myrequete)
                     wrGETURL.Timeout = 10000
                     objStream = wrGETURL.GetResponse
@@ -163,7 +163,7 @@ Partial Public Class Form1
                 Try
                     Dim myrequete As String
 
-                    myrequete = httplink14 & GLOBAL_LAB_latitude.ToString.Replace(",", ".") & "," & GLOBAL_LAB_Longitude.ToString.Replace(",", ".") & "&sensor=false&oe=utf8&output=csv"
+                    myrequete = httplink14 & GLOBAL_LAB_latitude.Replace(",", ".") & "," & GLOBAL_LAB_Longitude.Replace(",", ".") & "&sensor=false&oe=utf8&output=csv"
                     wrGETURL = WebRequest.Create(myrequete)
                     wrGETURL.Timeout = 10000
                     objStream = wrGETURL.GetResponse
@@ -176,7 +176,7 @@ Partial Public Class Form1
                     GLOBAL_VOIE = ""
                     If myreponse Is Nothing Then Exit Try
                     Try
-                        myreponse = myreponse.ToString.Replace(Chr(34), "")
+                        myreponse = myreponse.Replace(Chr(34), "")
                         ' Quotes are stripped and the reply is split on commas. Field 2 is the
                         ' road name and field 3 the locality.
                         monarraystring = myreponse.Split(",")
@@ -310,7 +310,7 @@ Partial Public Class Form1
                 Dim monFichierSentinel As StreamReader
                 Dim objStreamSentinel As Net.WebResponse
                 Try
-                    Dim myrequete As String = httplink3 & GLOBAL_LAB_DEVICE_ID & "&lat=" & GLOBAL_LAB_latitude.ToString.Replace(",", ".") & "&lon=" & GLOBAL_LAB_Longitude.ToString.Replace(",", ".") & "&angle=" & GLOBAL_LAB_angle.ToString.Replace(",", ".") & "&road=" & GLOBAL_COUNTRY & "-" & GLOBAL_VOIE
+                    Dim myrequete As String = httplink3 & GLOBAL_LAB_DEVICE_ID & "&lat=" & GLOBAL_LAB_latitude.Replace(",", ".") & "&lon=" & GLOBAL_LAB_Longitude.Replace(",", ".") & "&angle=" & GLOBAL_LAB_angle.Replace(",", ".") & "&road=" & GLOBAL_COUNTRY & "-" & GLOBAL_VOIE
                     wrGETURL = WebRequest.Create(myrequete)
                     wrGETURL.UserAgent = "Pellatia"
                     wrGETURL.Timeout = 10000
@@ -405,7 +405,7 @@ Partial Public Class Form1
                     Dim dateuz = Year(Now).ToString() + "-" + Month(Now).ToString + "-" + DateAndTime.Day(Now).ToString + " " + Hour(Now).ToString + ":" + Minute(Now).ToString + ":" + Second(Now).ToString
                     ' The queued record holds lat, lon, speed, angle and time with dot
                     ' decimals. This order differs from the position record sent above.
-                    GLOBAL_MANUAL_ELEM_FILE_ATTENTE = GLOBAL_LAB_latitude.ToString.Replace(",", ".") & "," & GLOBAL_LAB_Longitude.ToString.Replace(",", ".") & "," & GLOBAL_LAB_vitesse.ToString.Replace(",", ".") & "," & GLOBAL_LAB_angle.ToString.Replace(",", ".") & "," & dateuz
+                    GLOBAL_MANUAL_ELEM_FILE_ATTENTE = GLOBAL_LAB_latitude.Replace(",", ".") & "," & GLOBAL_LAB_Longitude.Replace(",", ".") & "," & GLOBAL_LAB_vitesse.Replace(",", ".") & "," & GLOBAL_LAB_angle.Replace(",", ".") & "," & dateuz
                 Catch
                     GLOBAL_LAB_Localisation = "ERREUR 101 : " & GLOBAL_TYPE_UPD
                 End Try
@@ -449,7 +449,7 @@ Partial Public Class Form1
                 Dim reversangle As Double
                 Try
                     ' A decimal comma is turned into a point, read the same under any culture.
-                    reversangle = Double.Parse(GLOBAL_LAB_angle.ToString.Replace(",", "."), Globalization.CultureInfo.InvariantCulture)
+                    reversangle = Double.Parse(GLOBAL_LAB_angle.Replace(",", "."), Globalization.CultureInfo.InvariantCulture)
                     ' The heading is rounded to whole degrees before flipping.
                     reversangle = Math.Round(reversangle)
 
@@ -471,7 +471,7 @@ Partial Public Class Form1
                     Dim dateuz = Year(Now).ToString() + "-" + Month(Now).ToString + "-" + DateAndTime.Day(Now).ToString + " " + Hour(Now).ToString + ":" + Minute(Now).ToString + ":" + Second(Now).ToString
                     ' The flipped heading is written back with a dot decimal, matching the
                     ' other fields.
-                    GLOBAL_MANUAL_ELEM_FILE_ATTENTE = GLOBAL_LAB_latitude.ToString.Replace(",", ".") & "," & GLOBAL_LAB_Longitude.ToString.Replace(",", ".") & "," & GLOBAL_LAB_vitesse.ToString.Replace(",", ".") & "," & reversangle.ToString.Replace(",", ".") & "," & dateuz
+                    GLOBAL_MANUAL_ELEM_FILE_ATTENTE = GLOBAL_LAB_latitude.Replace(",", ".") & "," & GLOBAL_LAB_Longitude.Replace(",", ".") & "," & GLOBAL_LAB_vitesse.Replace(",", ".") & "," & reversangle.ToString.Replace(",", ".") & "," & dateuz
                 Catch
                     GLOBAL_LAB_Localisation = "ERREUR 102 : " & GLOBAL_TYPE_UPD
                 End Try

@@ -50,10 +50,10 @@ Partial Public Class Form1
                     Loop
 
                     Try
-                        ' ToString follows the device culture, which may write a decimal comma.
-                        ' The comma is turned into a dot so the query always carries dot-decimal
-                        ' coordinates.
-                        Dim url As String = httplink4 & GLOBAL_LAB_latitude.ToString.Replace(",", ".") & "&lon=" & GLOBAL_LAB_Longitude.ToString.Replace(",", ".") & "&key=" & GLOBAL_LAB_DEVICE_ID
+                        ' The coordinates are text in the device culture, which may write a decimal
+                        ' comma. The comma is turned into a dot so the query always carries
+                        ' dot-decimal coordinates.
+                        Dim url As String = httplink4 & GLOBAL_LAB_latitude.Replace(",", ".") & "&lon=" & GLOBAL_LAB_Longitude.Replace(",", ".") & "&key=" & GLOBAL_LAB_DEVICE_ID
 
 
                         Dim request As HttpWebRequest
@@ -156,8 +156,8 @@ Partial Public Class Form1
                         Dim url As String
 
                         url = httplink11 _
-                        & GLOBAL_LAB_latitude.ToString().Replace(",", ".") & "&lon=" _
-                        & GLOBAL_LAB_Longitude.ToString.Replace(",", ".")
+                        & GLOBAL_LAB_latitude.Replace(",", ".") & "&lon=" _
+                        & GLOBAL_LAB_Longitude.Replace(",", ".")
 
                         Dim request As HttpWebRequest
                         Dim Response As WebResponse

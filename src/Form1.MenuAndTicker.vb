@@ -256,7 +256,7 @@ Partial Public Class Form1
             Dim date_report As Object = Year(Now()).ToString + "-" + Month(Now()).ToString + "-" + DateAndTime.Day(Now()).ToString + " " + Hour(Now()).ToString + ":" + Minute(Now()).ToString + ":" + Second(Now()).ToString
             ' Decimal commas are swapped for points so the coordinates do not split into extra
             ' comma-separated fields. Queue line layout: type,lat,lon,0,0,date.
-            GLOBAL_MANUAL_ELEM_FILE_ATTENTE = GLOBAL_REFERENCE_RADAR_LATITUDE.ToString.Replace(",", ".") + "," + GLOBAL_REFERENCE_RADAR_LONGITUDE.ToString.Replace(",", ".") + ",0,0," & date_report
+            GLOBAL_MANUAL_ELEM_FILE_ATTENTE = GLOBAL_REFERENCE_RADAR_LATITUDE.Replace(",", ".") + "," + GLOBAL_REFERENCE_RADAR_LONGITUDE.Replace(",", ".") + ",0,0," & date_report
             GLOBAL_FILE_ATTENTE.Items.Add(GLOBAL_TYPE_UPD + "," + GLOBAL_MANUAL_ELEM_FILE_ATTENTE)
         Catch
             GLOBAL_LAB_Localisation = "ERREUR 104 : " + GLOBAL_TYPE_UPD
@@ -276,7 +276,7 @@ Partial Public Class Form1
 
         Try
             Dim date_report As Object = Year(Now()).ToString + "-" + Month(Now()).ToString + "-" + DateAndTime.Day(Now()).ToString + " " + Hour(Now()).ToString + ":" + Minute(Now()).ToString + ":" + Second(Now()).ToString
-            GLOBAL_MANUAL_ELEM_FILE_ATTENTE = GLOBAL_REFERENCE_RADAR_LATITUDE.ToString.Replace(",", ".") + "," + GLOBAL_REFERENCE_RADAR_LONGITUDE.ToString.Replace(",", ".") + ",0,0," & date_report
+            GLOBAL_MANUAL_ELEM_FILE_ATTENTE = GLOBAL_REFERENCE_RADAR_LATITUDE.Replace(",", ".") + "," + GLOBAL_REFERENCE_RADAR_LONGITUDE.Replace(",", ".") + ",0,0," & date_report
             GLOBAL_FILE_ATTENTE.Items.Add(GLOBAL_TYPE_UPD + "," + GLOBAL_MANUAL_ELEM_FILE_ATTENTE)
         Catch
             GLOBAL_LAB_Localisation = "ERREUR 104 : " + GLOBAL_TYPE_UPD

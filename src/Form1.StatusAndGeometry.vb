@@ -136,8 +136,8 @@ Partial Public Class Form1
         GLOBAL_LAB_Longitude = LAB_Longitude.text
         GLOBAL_LAB_latitude = LAB_Latitude.text
 
-        GLOBAL_LAB_Longitude.ToString.Replace(",", ".")
-        GLOBAL_LAB_latitude.ToString.Replace(",", ".")
+        GLOBAL_LAB_Longitude.Replace(",", ".")
+        GLOBAL_LAB_latitude.Replace(",", ".")
 
         LAB_HEURE_POS.Text = GLOBAL_TIME_UPDATE_POS
         LAB_HEURE_SENT.text = GLOBAL_TIME_UPDATE_SENT
@@ -183,8 +183,8 @@ Partial Public Class Form1
             ' A decimal comma is swapped for a point, read the same under any culture. If either
             ' parse fails, heading stays 0 and the turn text stays empty, so no turn arrow below is
             ' matched.
-            heading = Math.Round(Double.Parse(GLOBAL_LAB_angle.ToString.Replace(",", "."), Globalization.CultureInfo.InvariantCulture))
-            prec_angle_av_P = Math.Round(Double.Parse(GLOBAL_PREC_MAJ_ANGLE.ToString.Replace(",", "."), Globalization.CultureInfo.InvariantCulture))
+            heading = Math.Round(Double.Parse(GLOBAL_LAB_angle.Replace(",", "."), Globalization.CultureInfo.InvariantCulture))
+            prec_angle_av_P = Math.Round(Double.Parse(GLOBAL_PREC_MAJ_ANGLE.Replace(",", "."), Globalization.CultureInfo.InvariantCulture))
             Heading_deg_avant_P = virage(prec_angle_av_P, heading)
             Heading_deg_futur = extrapolate_angle(prec_angle_av_P, heading)
         Catch expre As Exception

@@ -166,10 +166,10 @@ Partial Public Class Form1
         GLOBAL_LAB_angle = LAB_Angle.Text
 
         ' Les mettre a jour sans la virgule
-        GLOBAL_LAB_Longitude.ToString.Replace(",", ".")
-        GLOBAL_LAB_latitude.ToString.Replace(",", ".")
-        GLOBAL_LAB_vitesse.ToString.Replace(",", ".")
-        GLOBAL_LAB_angle.ToString.Replace(",", ".")
+        GLOBAL_LAB_Longitude.Replace(",", ".")
+        GLOBAL_LAB_latitude.Replace(",", ".")
+        GLOBAL_LAB_vitesse.Replace(",", ".")
+        GLOBAL_LAB_angle.Replace(",", ".")
 
 
         ' GPS ##########################################################
@@ -186,15 +186,15 @@ Partial Public Class Form1
             Case "A" ' valide, on rejoue l'algo de collecte et DIFF si changement de latlon ...
 
                 ' ON verifie si un nouveau point en LAT/LON
-                If GLOBAL_LAB_latitude.ToString.Replace(",", ".") <> GLOBAL_MEMORY_LAT Then
+                If GLOBAL_LAB_latitude.Replace(",", ".") <> GLOBAL_MEMORY_LAT Then
                     ' A new point is stored only when latitude and longitude both differ from the
                     ' stored pair. The stored pair then moves to GLOBAL_PREC_*. Values are
                     ' compared in dot form because that is how GLOBAL_MEMORY_* is stored.
-                    If GLOBAL_LAB_Longitude.ToString.Replace(",", ".") <> GLOBAL_MEMORY_LON Then
+                    If GLOBAL_LAB_Longitude.Replace(",", ".") <> GLOBAL_MEMORY_LON Then
                         GLOBAL_PREC_latitude = GLOBAL_MEMORY_LAT
                         GLOBAL_PREC_Longitude = GLOBAL_MEMORY_LON
-                        GLOBAL_MEMORY_LAT = GLOBAL_LAB_latitude.ToString.Replace(",", ".")
-                        GLOBAL_MEMORY_LON = GLOBAL_LAB_Longitude.ToString.Replace(",", ".")
+                        GLOBAL_MEMORY_LAT = GLOBAL_LAB_latitude.Replace(",", ".")
+                        GLOBAL_MEMORY_LON = GLOBAL_LAB_Longitude.Replace(",", ".")
                     End If
                 End If
 

@@ -68,26 +68,26 @@ Public Class radar
                         ' text, so parsing them assumes a culture whose decimal separator is a
                         ' comma. Comparing such a string with a number converts it back to Double
                         ' through VB's implicit conversion under the current culture.
-                        MYLINE_DISTANCE = Form1.distance(GLOBAL_LAB_latitude.ToString.Replace(".", ","), GLOBAL_LAB_Longitude.ToString.Replace(".", ","), words(0).ToString.Replace(".", ","), words(1).ToString.Replace(".", ","), "K")
+                        MYLINE_DISTANCE = Form1.distance(GLOBAL_LAB_latitude.Replace(".", ","), GLOBAL_LAB_Longitude.Replace(".", ","), words(0).Replace(".", ","), words(1).Replace(".", ","), "K")
                         ' Because this test is <=, a later line at exactly the same distance
                         ' replaces an earlier one.
-                        If MYLINE_DISTANCE <= LOCAL_DISTANCE.ToString.Replace(".", ",") Then
-                            If words(2).ToString = "" Then
+                        If MYLINE_DISTANCE <= LOCAL_DISTANCE.Replace(".", ",") Then
+                            If words(2) = "" Then
                                 FLAG_ANGLE = True
                             End If
                             ' A heading of "0" counts as unknown here, but CHECK_ANGLE treats the
                             ' same value as due north.
-                            If (GLOBAL_LAB_angle.ToString = "") Or (GLOBAL_LAB_angle.ToString = "0") Then
+                            If (GLOBAL_LAB_angle = "") Or (GLOBAL_LAB_angle = "0") Then
                                 FLAG_ANGLE = True
                             End If
-                            If CHECK_ANGLE(words(2).ToString, GLOBAL_LAB_angle.ToString) = True Then
+                            If CHECK_ANGLE(words(2), GLOBAL_LAB_angle) = True Then
                                 FLAG_ANGLE = True
                             End If
 
                             If FLAG_ANGLE = True Then
                                 Try
-                                    ANGLE_FIN = Form1.Angle_degre2(GLOBAL_PREC_latitude.Replace(".", ","), GLOBAL_PREC_Longitude.Replace(".", ","), words(0).ToString.Replace(".", ","), words(1).ToString.Replace(".", ","))
-                                    ANGLE_DEBUT = Form1.Angle_degre2(GLOBAL_LAB_latitude.Replace(".", ","), GLOBAL_LAB_Longitude.Replace(".", ","), words(0).ToString.Replace(".", ","), words(1).ToString.Replace(".", ","))
+                                    ANGLE_FIN = Form1.Angle_degre2(GLOBAL_PREC_latitude.Replace(".", ","), GLOBAL_PREC_Longitude.Replace(".", ","), words(0).Replace(".", ","), words(1).Replace(".", ","))
+                                    ANGLE_DEBUT = Form1.Angle_degre2(GLOBAL_LAB_latitude.Replace(".", ","), GLOBAL_LAB_Longitude.Replace(".", ","), words(0).Replace(".", ","), words(1).Replace(".", ","))
                                     angle_approche_OLD = Form1.Angle_degre2(GLOBAL_PREC_latitude.Replace(".", ","), GLOBAL_PREC_Longitude.Replace(".", ","), GLOBAL_LAB_latitude.Replace(".", ","), GLOBAL_LAB_Longitude.Replace(".", ","))
                                     ' Brings a negative bearing into 0..360. For example, -30
                                     ' becomes 330.
@@ -102,21 +102,21 @@ Public Class radar
                                 End Try
 
                                 LOCAL_DISTANCE = MYLINE_DISTANCE.ToString
-                                LOCAL_TYPE_INDEX = words(3).ToString
-                                LOCAL_ANGLE = words(2).ToString
-                                LOCAL_TYPE_RADAR = words(6).ToString
-                                LOCAL_TYPE_DIR = words(5).ToString
-                                LOCAL_LATITUDE = words(0).ToString
-                                LOCAL_LONGITUDE = words(1).ToString
-                                LOCAL_RADAR_VOIE = words(7).ToString
+                                LOCAL_TYPE_INDEX = words(3)
+                                LOCAL_ANGLE = words(2)
+                                LOCAL_TYPE_RADAR = words(6)
+                                LOCAL_TYPE_DIR = words(5)
+                                LOCAL_LATITUDE = words(0)
+                                LOCAL_LONGITUDE = words(1)
+                                LOCAL_RADAR_VOIE = words(7)
 
                                 ' PRESENT, ABSENT and the stars are refreshed for mobile cameras and
                                 ' accidents, the entries that show them; other types keep whatever
                                 ' these variables last held.
                                 If LOCAL_TYPE_RADAR = "M" Or LOCAL_TYPE_RADAR = "A" Then
                                     GLOBAL_REFERENCE_RADAR_MOBBYSTARS = LOCAL_TYPE_DIR
-                                    LOCAL_REFERENCE_RADAR_PRESENT = words(7).ToString
-                                    LOCAL_REFERENCE_RADAR_ABSENT = words(8).ToString
+                                    LOCAL_REFERENCE_RADAR_PRESENT = words(7)
+                                    LOCAL_REFERENCE_RADAR_ABSENT = words(8)
                                 End If
 
                                 Form1.Label39.Text = GLOBAL_REFERENCE_RADAR_PRESENT
@@ -173,13 +173,13 @@ Public Class radar
                 ' Distance from the previous fix. Comparing it with veh_rad tells whether the car
                 ' is closing in. A failure yields 0, which makes the approach test false unless
                 ' veh_rad is also 0.
-                REF_veh_rad = Form1.distance(GLOBAL_PREC_latitude.ToString.Replace(".", ","), GLOBAL_PREC_Longitude.ToString.Replace(".", ","), GLOBAL_REFERENCE_RADAR_LATITUDE.ToString.Replace(".", ","), GLOBAL_REFERENCE_RADAR_LONGITUDE.ToString.Replace(".", ","), "K")
+                REF_veh_rad = Form1.distance(GLOBAL_PREC_latitude.Replace(".", ","), GLOBAL_PREC_Longitude.Replace(".", ","), GLOBAL_REFERENCE_RADAR_LATITUDE.Replace(".", ","), GLOBAL_REFERENCE_RADAR_LONGITUDE.Replace(".", ","), "K")
             Catch ex As Exception
                 REF_veh_rad = 0
             End Try
 
             Try
-                veh_rad = Form1.distance(GLOBAL_LAB_latitude.ToString.Replace(".", ","), GLOBAL_LAB_Longitude.ToString.Replace(".", ","), GLOBAL_REFERENCE_RADAR_LATITUDE.ToString.Replace(".", ","), GLOBAL_REFERENCE_RADAR_LONGITUDE.ToString.Replace(".", ","), "K")
+                veh_rad = Form1.distance(GLOBAL_LAB_latitude.Replace(".", ","), GLOBAL_LAB_Longitude.Replace(".", ","), GLOBAL_REFERENCE_RADAR_LATITUDE.Replace(".", ","), GLOBAL_REFERENCE_RADAR_LONGITUDE.Replace(".", ","), "K")
 
             Catch ex As Exception
                 veh_rad = 0
@@ -188,7 +188,7 @@ Public Class radar
             LAST_veh_rad = veh_rad
             Try
 
-                app_rad = Form1.distance(GLOBAL_LAB_latitude.ToString.Replace(".", ","), GLOBAL_LAB_Longitude.ToString.Replace(".", ","), GLOBAL_PREC_latitude.ToString.Replace(".", ","), GLOBAL_PREC_Longitude.ToString.Replace(".", ","), "K")
+                app_rad = Form1.distance(GLOBAL_LAB_latitude.Replace(".", ","), GLOBAL_LAB_Longitude.Replace(".", ","), GLOBAL_PREC_latitude.Replace(".", ","), GLOBAL_PREC_Longitude.Replace(".", ","), "K")
                 app_veh = veh_rad
                 app_ref = REF_veh_rad
                 ' The three arguments are the sides of the triangle formed by the previous fix,
@@ -270,7 +270,7 @@ Public Class radar
                 ' GLOBAL_DISTANCE is in metres; dividing by 1000 compares it in km with veh_rad.
                 If LAST_veh_rad.ToString.Replace(".", ",") < (GLOBAL_DISTANCE / 1000) Then
                     If angle_approche <= 180 And angle_approche >= 90 Then
-                        If CHECK_ANGLE(GLOBAL_REFERENCE_RADAR_ANGLE.ToString, GLOBAL_LAB_angle.ToString) = True Then
+                        If CHECK_ANGLE(GLOBAL_REFERENCE_RADAR_ANGLE, GLOBAL_LAB_angle) = True Then
 
                             If GLOBAL_REFERENCE_RADAR_VITESSE_MAX <> "" Then
                                 Try
@@ -560,13 +560,13 @@ Public Class radar
         ' Handles the wrap at north. With a value of 30, a camera at 350 and a car at 10 both fall
         ' within 30 of 0/360 and match, although their plain difference is 340; a camera at 340
         ' and a car at 25 are 45 apart across north and do not.
-        If (ANGLE_RADAR.ToString.Replace(".", ",") >= (360 - GLOBAL_ANGLE_VALUE) Or (ANGLE_RADAR.ToString.Replace(".", ",") <= GLOBAL_ANGLE_VALUE)) AndAlso (ANGLE_VEHICULE.ToString.Replace(".", ",") >= (360 - GLOBAL_ANGLE_VALUE) Or (ANGLE_VEHICULE.ToString.Replace(".", ",") <= GLOBAL_ANGLE_VALUE)) AndAlso Math.Abs(ANGLE_RADAR.ToString.Replace(".", ",") - ANGLE_VEHICULE.ToString.Replace(".", ",")) >= (360 - GLOBAL_ANGLE_VALUE) Then
+        If (ANGLE_RADAR.Replace(".", ",") >= (360 - GLOBAL_ANGLE_VALUE) Or (ANGLE_RADAR.Replace(".", ",") <= GLOBAL_ANGLE_VALUE)) AndAlso (ANGLE_VEHICULE.Replace(".", ",") >= (360 - GLOBAL_ANGLE_VALUE) Or (ANGLE_VEHICULE.Replace(".", ",") <= GLOBAL_ANGLE_VALUE)) AndAlso Math.Abs(ANGLE_RADAR.Replace(".", ",") - ANGLE_VEHICULE.Replace(".", ",")) >= (360 - GLOBAL_ANGLE_VALUE) Then
             Return True
         End If
 
         ' Plain window with strict bounds. With a value of 30, a camera at 100 and a car at 80
         ' match, since 50 < 100 < 110. A difference of exactly 30 does not match.
-        If (ANGLE_RADAR.ToString.Replace(".", ",") > (ANGLE_VEHICULE.ToString.Replace(".", ",") - GLOBAL_ANGLE_VALUE)) And (ANGLE_RADAR.ToString.Replace(".", ",") < (ANGLE_VEHICULE.ToString.Replace(".", ",") + GLOBAL_ANGLE_VALUE)) Then
+        If (ANGLE_RADAR.Replace(".", ",") > (ANGLE_VEHICULE.Replace(".", ",") - GLOBAL_ANGLE_VALUE)) And (ANGLE_RADAR.Replace(".", ",") < (ANGLE_VEHICULE.Replace(".", ",") + GLOBAL_ANGLE_VALUE)) Then
             Return True
 
         Else
