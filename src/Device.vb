@@ -223,8 +223,7 @@ Public Class BatteryStatus
         If Me.statusValid Then
             Return Me.Status.BatteryLifePercent
         Else
-            ' 255 is the same value as BATTERY_PERCENTAGE_UNKNOWN.
-            Return 255
+            Return BatteryFlags.BATTERY_PERCENTAGE_UNKNOWN
         End If
     End Function
 

@@ -66,7 +66,7 @@ Public Class OSMTileDownloader
 
         ' Stop sits at index 0 and new-download at index 1, so a wait result of 0 always means
         ' stop, and stop wins when both are signaled.
-        waitHandlesPtr = UnmanagedMutex.LocalAlloc(64, 2 * 4)  ' LPTR, 2 wait handles
+        waitHandlesPtr = UnmanagedMutex.LocalAlloc(UnmanagedMutex.LMEM_ZEROINIT, 2 * 4)  ' 2 wait handles
         System.Runtime.InteropServices.Marshal.WriteInt32( _
             waitHandlesPtr, _
             0, _
@@ -116,9 +116,9 @@ Public Class OSMTileDownloader
         ' Zeroed handles and a cleared thread let the next Download start a fresh thread with new
         ' events.
         UnmanagedMutex.CloseHandle(stopHandle)
-        stopHandle = CType(0, IntPtr)
+        stopHandle = IntPtr.Zero
         UnmanagedMutex.CloseHandle(newDownloadHandle)
-        newDownloadHandle = CType(0, IntPtr)
+        newDownloadHandle = IntPtr.Zero
 
         downloaderThread = Nothing
     End Sub
