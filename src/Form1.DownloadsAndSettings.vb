@@ -17,7 +17,7 @@ Partial Public Class Form1
     ''' it stays at its threshold, so the next call tries again.
     ''' </summary>
     Public Sub thread_collecte_bis()
-        Dim XmlOk As Boolean
+        Dim TraficOk As Boolean
 
         STATUS_MAJ_RADARS = False
 
@@ -171,7 +171,7 @@ Partial Public Class Form1
                         reader = New StreamReader(Response.GetResponseStream)
 
                         ' An error line from the server clears it.
-                        XmlOk = True
+                        TraficOk = True
                         Do
                             res = reader.ReadLine
 
@@ -197,7 +197,7 @@ Partial Public Class Form1
                                     End If
                                 End If
                                 If InStr(res, "Get_Mobile_Error") Then
-                                    XmlOk = False
+                                    TraficOk = False
                                 End If
                             End If
 
@@ -205,7 +205,7 @@ Partial Public Class Form1
 
                         Response.Close()
                         reader.Close()
-                        STATUS_MAJ_TRAFIC = XmlOk
+                        STATUS_MAJ_TRAFIC = TraficOk
 
                     Catch ex As Exception
                         STATUS_MAJ_TRAFIC = False

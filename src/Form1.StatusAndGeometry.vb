@@ -177,7 +177,7 @@ Partial Public Class Form1
 
         Dim heading As Double = 0.0
         Dim prec_angle_av_P As Double = 0.0
-        Dim Heading_deg_avant_P As String = ""
+        Dim sens_virage As String = ""
         Dim Heading_deg_futur As Double = 0.0
         Try
             ' A decimal comma is swapped for a point, read the same under any culture. If either
@@ -185,7 +185,7 @@ Partial Public Class Form1
             ' matched.
             heading = Math.Round(Double.Parse(GLOBAL_LAB_angle.Replace(",", "."), Globalization.CultureInfo.InvariantCulture))
             prec_angle_av_P = Math.Round(Double.Parse(GLOBAL_PREC_MAJ_ANGLE.Replace(",", "."), Globalization.CultureInfo.InvariantCulture))
-            Heading_deg_avant_P = virage(prec_angle_av_P, heading)
+            sens_virage = virage(prec_angle_av_P, heading)
             Heading_deg_futur = extrapolate_angle(prec_angle_av_P, heading)
         Catch expre As Exception
 
@@ -197,13 +197,13 @@ Partial Public Class Form1
             ' does not parse, image 3 is used. A turn text other than the three below keeps the
             ' previous image.
             If CDbl(LAB_cockpit.Text) > 20 Then
-                If Heading_deg_avant_P = "DROITE" Then
+                If sens_virage = "DROITE" Then
                     Me.PictureBox37.Image = Me.directions.Images.Item(0)
                 End If
-                If Heading_deg_avant_P = "GAUCHE" Then
+                If sens_virage = "GAUCHE" Then
                     Me.PictureBox37.Image = Me.directions.Images.Item(1)
                 End If
-                If Heading_deg_avant_P = "DEVANT" Then
+                If sens_virage = "DEVANT" Then
                     Me.PictureBox37.Image = Me.directions.Images.Item(2)
                 End If
             Else
